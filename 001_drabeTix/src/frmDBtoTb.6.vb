@@ -1,0 +1,786 @@
+Partial Public Class frmDBtoTb
+    Inherits System.Windows.Forms.Form
+
+    'Windows フォーム デザイナで必要です。
+
+    ''' <summary>
+    ''' SQLServerDBをMDBにリバースする.
+    ''' </summary>
+    Private Function SQLServerDBtoMDBReverse(ByVal strFileFull As String, _
+                                             ByVal strSystemNm As String) _
+                                             As eRetCode
+        SQLServerDBtoMDBReverse = eRetCode.failed
+
+        Dim strMsg As String = ""
+
+        Dim lngRecCount As Integer = 0
+
+        Dim blnIsExits As Boolean = False
+
+        Dim strMDBTableNm As String = ""
+        Dim strTableNm As String = ""
+        Dim strTableID As String = ""
+
+        Dim intStringLen As Integer = 0
+
+        Dim intErrRowNo As Integer = 0
+
+        Dim cmd As New System.Data.SqlClient.SqlCommand()
+        Dim reader As System.Data.SqlClient.SqlDataReader = Nothing
+        Dim strSQlServerUser As String = txtSQLServerUserName.Text.Trim()
+        Dim oTables As New List(Of minfTable)
+        Dim oTable As New minfTable
+
+        Dim strTitle As String = ""
+
+        Dim intRowNo As Integer = 0
+
+        Dim strTCode As String = ""
+        Dim strFName As String = ""
+        Dim strKName As String = ""
+        Dim strT As String = ""
+        Dim lngL As Long = 0
+        Dim intD As Integer = 0
+        Dim intS As Integer = 0
+        Dim strDT As String = ""
+        Dim strP As String = ""
+        Dim strN As String = ""
+        Dim strR As String = ""
+        Dim strKR As String = ""
+
+        Dim strWk As String = ""
+        Dim strWk2 As String = ""
+        Dim strWk3 As String = ""
+
+        Dim aryWk() As String = Nothing
+
+        Dim lngRC As Double = 0
+
+        Dim cnMDB As System.Data.OleDb.OleDbConnection = Nothing
+        Dim cmdOle As New System.Data.OleDb.OleDbCommand()
+        Dim rederOle As System.Data.OleDb.OleDbDataReader = Nothing
+
+        Dim strSQL As String = ""
+        Dim lngID As Long = 0
+        Dim MAX_COMMENTS As Integer = 254
+        Dim mPrefix As String = ""
+        Dim mSuffix As String = ""
+
+        Dim blnIsRivarseTable As Boolean = False
+        Dim intReverseDB As Integer = 0
+
+
+        lblMessageStatus.Visible = True
+        objProgressBar.Visible = True
+        Application.DoEvents()
+
+        ' When the combo shows mMSG_NON, no affix is added. Otherwise the trimmed text becomes a
+        ' prefix when the position combo reads mMSG_BEFORE, and a suffix in every other case.
+        Select Case cmbAddString.Text
+            Case mMSG_NON
+                mPrefix = ""
+                mSuffix = ""
+
+            Case Else
+                If cmbAddPos.Text = mMSG_BEFORE Then
+                    mPrefix = cmbAddString.Text.Trim
+                    mSuffix = ""
+                Else
+                    mPrefix = ""
+                    mSuffix = cmbAddString.Text.Trim
+                End If
+        End Select
+
+        Try
+            pRetVal = MDBConnect(strFileFull, cnMDB)
+            If pRetVal = eRetCode.failed Then
+                strMsg = "MDBファイルに接続できませんでした."
+                AddLog(strMsg.Replace(vbCrLf, "."), True, True, "")
+
+                strMsg = txtMDBFile.Text
+                AddLog(strMsg.Replace(vbCrLf, "."), False, True, "")
+                Exit Try
+            End If
+
+
+            strMsg = strSQlServerUser & " から " & txtMDBFile.Text & "." & strSystemNm & " へ"
+            AddLog(strMsg, False, False, "")
+
+            cmd.Connection = mSQLServerConn
+            cmdOle.Connection = cnMDB
+
+            ' This returns one row per table, sorted by table name and then owner. The join on
+            ' minor_id = 0 picks table-level extended properties, and a table with several such
+            ' properties appears once per property.
+            strSQL = "SELECT"
+            strSQL &= "	 u.NAME   as TABLE_OWNER"
+            strSQL &= "	,t.NAME   as TABLE_NAME"
+            strSQL &= "	,ep.VALUE as COMMENTS"
+            strSQL &= "	,t.object_id"
+            strSQL &= "	FROM sys.tables AS t"
+            strSQL &= "		 LEFT OUTER JOIN sys.extended_properties as ep"
+            strSQL &= "			ON t.object_id = ep.major_id AND ep.minor_id = 0"
+            strSQL &= "		 LEFT OUTER JOIN sysobjects as o"
+            strSQL &= "			ON t.object_id = o.id"
+            strSQL &= "		 LEFT OUTER JOIN sys.sysusers as u"
+            strSQL &= "			ON o.uid = u.uid"
+            strSQL &= " Order By 2,1"
+            cmd.CommandText = strSQL
+
+            reader = cmd.ExecuteReader()
+            If reader.HasRows = False Then
+                strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                AddLog(strMsg, False, True, "")
+                reader.Close()
+                Exit Try
+            End If
+
+            Do While (reader.Read())
+                With oTable
+                    .strTableOWNER = pIn2String(reader("TABLE_OWNER"), False, "", False)
+                    .strTableName = pIn2String(reader("TABLE_NAME"), False, "", False)
+                    .strComment = pIn2String(reader("COMMENTS"), False, "", False)
+                    .lngObjectID = pIn2Number(reader("object_id"))
+                End With
+                oTables.Add(oTable)
+            Loop
+            reader.Close()
+
+            ' Processing stops here when no table row was read, as well as when HasRows was false.
+            If oTables.Count = 0 Then
+                strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                AddLog(strMsg, False, True, "")
+                Exit Try
+            End If
+
+            strMsg = strSQlServerUser & ".に " & oTables.Count.ToString("#,0") & " のテーブルがありました."
+            AddLog(strMsg, False, False, "")
+
+            ' The maximum is Count + 1 so that the highest value set in the loop, Count - 1,
+            ' always stays within range.
+            objProgressBar.Maximum = oTables.Count + 1
+            objProgressBar.Minimum = 0
+            objProgressBar.Value = 0
+
+            For lngRecCount = 0 To oTables.Count - 1
+
+                strTableNm = oTables(lngRecCount).strTableName
+                ' strTableNm is the SQL Server name, used for lookups and counts. strMDBTableNm
+                ' adds the prefix or suffix. For example, "T_" placed before "ORDERS" gives
+                ' "T_ORDERS".
+                strMDBTableNm = mPrefix & oTables(lngRecCount).strTableName & mSuffix
+
+                strKR = oTables(lngRecCount).strComment
+                lngID = oTables(lngRecCount).lngObjectID
+
+                ' Comments are cleaned first and then cut to MAX_COMMENTS (254) characters.
+                ' Cutting after cleaning keeps the stored value within the limit.
+                If strKR.Length > 0 Then
+                    strKR = pReplaceDbInvalidChar(strKR, 0)
+                End If
+
+                If strKR.Length > MAX_COMMENTS Then
+                    strKR = strKR.Substring(0, 254)
+                End If
+
+                ' The short name is at most the first 20 characters, then trimmed. For example,
+                ' "T_CUSTOMER_ORDER_HISTORY" (24 characters) becomes "T_CUSTOMER_ORDER_HIS".
+                intStringLen = strMDBTableNm.Length
+                If intStringLen > 20 Then
+                    intStringLen = 20
+                End If
+
+                strTableID = strMDBTableNm.Substring(0, intStringLen).Trim()
+
+                lblMessageStatus.Text = " " & strTableNm & " 処理中です..."
+
+                AddLog(" Reverce : " & strTableNm, False, False, "")
+
+                objProgressBar.Value = lngRecCount
+                Application.DoEvents()
+
+                lngRC = 0
+                ' Counting rows runs COUNT(*) on every table, so it is done only when chkGetCount
+                ' is checked. Otherwise 0 is stored as 現在数.
+                If chkGetCount.Checked = False Then
+                    lngRC = 0
+                Else
+                    'レコード件数取得
+                    lblMessageCount.Visible = True
+                    Application.DoEvents()
+
+                    lblMessageCount.Visible = True
+                    Application.DoEvents()
+
+                    strSQL = "SELECT "
+                    strSQL &= " COUNT(*) CNT"
+                    ' Each "]" is doubled so that a name containing "]" stays one bracketed
+                    ' identifier. The name carries no owner, so SQL Server resolves it through the
+                    ' login's default schema.
+                    strSQL &= " FROM [" & strTableNm.Replace("]", "]]") & "]"
+                    cmd.CommandText = strSQL
+                    ' cmd is reused for every query, so old parameters are cleared before each new
+                    ' command text.
+                    cmd.Parameters.Clear()
+
+                    reader = cmd.ExecuteReader()
+
+                    If reader.HasRows Then
+                        reader.Read()
+                        lngRC = pIn2Number(reader("CNT"))
+                    Else
+
+                    End If
+
+                    reader.Close()
+
+                End If
+
+                ' This returns one row per column of the table whose object_id is lngID, in
+                ' column_id order. The subquery supplies key_ordinal only for primary key columns
+                ' of the table named @TableName, matched by column name. Every other column gets
+                ' NULL there, which ends up as an empty strP.
+                strSQL = " SELECT"
+                strSQL &= " c.name    as COLUMN_NAME"
+                strSQL &= " ,tp.name  as DATA_TYPE"
+                strSQL &= " ,c.max_length as DATA_LENGTH"
+                strSQL &= " ,0 as DATA_PRECISION"
+                strSQL &= " ,c.scale  as DATA_SCALE"
+                strSQL &= " ,c.is_nullable as NULLABLE"
+                strSQL &= " ,c.column_id as column_id"
+                strSQL &= " ,df.name  as DATA_DEFAULT"
+                strSQL &= " ,ep.value as COMMENTS"
+                strSQL &= " ,pk.key_ordinal  as PK_NANE"
+                strSQL &= " FROM sys.columns as c"
+                strSQL &= " 	LEFT OUTER JOIN sys.tables as t"
+                strSQL &= " 		ON  c.object_id = t.object_id "
+                strSQL &= " 	LEFT OUTER JOIN sys.schemas as s"
+                strSQL &= " 		ON  s.schema_id = t.schema_id"
+                strSQL &= " 	LEFT OUTER JOIN sys.types as tp"
+                strSQL &= " 		ON  c.system_type_id = tp.system_type_id"
+                strSQL &= "        AND c.user_type_id  = tp.user_type_id"
+                strSQL &= " 	LEFT OUTER JOIN sys.default_constraints as df"
+                strSQL &= " 		ON  df.parent_object_id = c.object_id"
+                strSQL &= "        AND df.parent_column_id = c.column_id"
+                strSQL &= "    LEFT JOIN sys.extended_properties as ep"
+                strSQL &= "        ON  ep.major_id = c.object_id "
+                strSQL &= "        AND ep.minor_id = C.column_id "
+                strSQL &= "	LEFT OUTER JOIN ("
+                strSQL &= "		SELECT"
+                strSQL &= "			idx_cols.key_ordinal AS key_ordinal"
+                strSQL &= "			,cols.name            AS col_name"
+                strSQL &= "		FROM sys.tables tbls"
+                strSQL &= "			INNER JOIN sys.key_constraints key_const "
+                strSQL &= "				ON  tbls.object_id = key_const.parent_object_id"
+                strSQL &= "				AND key_const.type = 'PK'"
+                strSQL &= "				AND tbls.name=@TableName"
+                strSQL &= "			INNER JOIN sys.index_columns idx_cols"
+                strSQL &= "				ON  key_const.parent_object_id = idx_cols.object_id"
+                strSQL &= "				AND key_const.unique_index_id = idx_cols.index_id"
+                strSQL &= "			INNER JOIN sys.columns cols"
+                strSQL &= "				ON  idx_cols.object_id = cols.object_id"
+                strSQL &= "				AND idx_cols.column_id = cols.column_id"
+                strSQL &= "	) AS pk "
+                strSQL &= "	ON  c.name = pk.col_name"
+                strSQL &= " WHERE c.object_id = " & lngID.ToString
+                strSQL &= " ORDER BY c.column_id"
+                cmd.CommandText = strSQL
+                cmd.Parameters.Clear()
+                ' @TableName is the bare SQL Server name, without the prefix or suffix.
+                cmd.Parameters.AddWithValue("@TableName", strTableNm)
+
+                reader = cmd.ExecuteReader()
+
+                ' A table with no columns returned is logged and skipped, and its catalog row is
+                ' neither created nor updated.
+                If reader.HasRows = False Then
+                    strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                    AddLog(strMsg, False, True, "")
+                    reader.Close()
+                Else
+
+                    ' From here on lngID holds the catalog ID from MAS_TABLEINFO, not the SQL
+                    ' Server object_id. The delete and the detail inserts key on this value, and 0
+                    ' means no catalog row was found.
+                    lngID = 0
+
+                    ' The catalog row is found by the SQL Server name in 画面名等 together with the
+                    ' system name. Only the first matching row is read.
+                    strSQL = "Select "
+                    strSQL &= " * "
+                    strSQL &= " FROM MAS_TABLEINFO "
+                    strSQL &= " WHERE 画面名等   = ?"
+                    strSQL &= " AND   システム名 = ?"
+                    cmdOle.CommandText = strSQL
+                    cmdOle.Parameters.Clear()
+                    cmdOle.Parameters.AddWithValue("?", strTableNm)
+                    cmdOle.Parameters.AddWithValue("?", If(strSystemNm, ""))
+
+                    rederOle = cmdOle.ExecuteReader()
+                    If rederOle.HasRows = False Then
+                        blnIsExits = False
+                    Else
+                        rederOle.Read()
+                        blnIsExits = True
+                        lngID = pIn2Number(rederOle("ID"))
+                        ' A REVERSE_DB of zero marks a row registered by hand. Such a row only
+                        ' gets 現在数, テーブル名 and ファイル種別 refreshed, and its details are left alone.
+                        intReverseDB = pIn2Number(rederOle("REVERSE_DB"))
+                        If intReverseDB = 0 Then
+                            blnIsRivarseTable = False
+                        Else
+                            blnIsRivarseTable = True
+                        End If
+                    End If
+                    rederOle.Close()
+
+                    If blnIsExits = True Then
+                        'Update MAS_TABLEINFO
+                        strSQL = "UPDATE MAS_TABLEINFO"
+                        strSQL &= " SET "
+                        cmdOle.Parameters.Clear()
+                        ' OleDb parameters are positional, so each AddWithValue must come in the
+                        ' same order as its "?" in the text. Here that order is 日本語名 (only for
+                        ' reverse rows) and then テーブル名. Values written into the text as literals
+                        ' use no parameter.
+                        If blnIsRivarseTable = False Then
+                            strSQL &= " 現在数  = " & lngRC.ToString
+                        Else
+                            If chkNameJPN.Checked = False Then
+                                strSQL &= " 日本語名  = ?"
+                                cmdOle.Parameters.AddWithValue("?", strTableNm)
+                            Else
+                                strSQL &= " 日本語名  = ?"
+                                cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
+                            End If
+                            strSQL &= ",現在数  = " & lngRC.ToString
+                        End If
+                        strSQL &= " ,テーブル名    = ?"
+                        cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
+                        strSQL &= " ,ファイル種別  = 'SQL Server'"
+                        strSQL &= " WHERE ID       =  " & lngID.ToString
+                        cmdOle.CommandText = strSQL
+                        cmdOle.ExecuteNonQuery()
+
+                    Else
+                        'insert MAS_TABLEINFO
+                        strSQL = " InSert Into MAS_TABLEINFO ( "
+                        strSQL &= "  システム名"
+                        strSQL &= " ,画面名等"
+                        strSQL &= " ,テーブル名"
+                        strSQL &= " ,日本語名"
+                        strSQL &= " ,分類"
+                        strSQL &= " ,概要"
+                        strSQL &= " ,格納先"
+                        strSQL &= " ,ファイル種別"
+                        strSQL &= " ,作成年月日"
+                        strSQL &= " ,更新年月日"
+                        strSQL &= " ,作成者"
+                        strSQL &= " ,修正許可"
+                        strSQL &= " ,削除フラグ"
+                        strSQL &= " ,REVERSE_DB"
+                        strSQL &= " ,略名"
+                        strSQL &= " ,作成間隔"
+                        strSQL &= " ,現在数"
+                        strSQL &= " ,現在保持"
+                        strSQL &= " ) Values ("
+                        ' The parameter order must match the "?" slots: システム名, 画面名等, テーブル名, 日本語名,
+                        ' 分類, 概要, 作成者, 略名. The dates, flags, 作成間隔, 現在数 and 現在保持 are written into
+                        ' the text and add no parameter.
+                        cmdOle.Parameters.Clear()
+                        strSQL &= "  ?"
+                        cmdOle.Parameters.AddWithValue("?", If(strSystemNm, ""))
+                        strSQL &= " ,?"
+                        cmdOle.Parameters.AddWithValue("?", strTableNm)
+                        strSQL &= " ,?"
+                        cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
+                        If chkNameJPN.Checked = False Then
+                            strSQL &= " ,?"
+                            cmdOle.Parameters.AddWithValue("?", strTableNm)
+                        Else
+                            strSQL &= " ,?"
+                            cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
+                        End If
+                        strSQL &= " ,?"
+                        cmdOle.Parameters.AddWithValue("?", If(GetTableNameTo分類(strTableNm), ""))
+                        ' When the table has no comment, 概要 falls back to "Reverse : " plus the
+                        ' SQL Server name.
+                        If strKR.Length = 0 Then
+                            strSQL &= " ,?"
+                            cmdOle.Parameters.AddWithValue("?", "Reverse : " & strTableNm)
+                        Else
+                            strSQL &= " ,?"
+                            cmdOle.Parameters.AddWithValue("?", strKR)
+                        End If
+                        strSQL &= " ,'" & "Server" & "'"
+                        strSQL &= " ,'" & "SQL Server" & "'"
+                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
+                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
+                        strSQL &= " ,?"
+                        cmdOle.Parameters.AddWithValue("?", mUserName & " ")
+                        ' 修正許可 and 削除フラグ get 0, and REVERSE_DB gets -1 (True). That REVERSE_DB
+                        ' value makes later runs treat this row as a reverse row and rebuild its
+                        ' details.
+                        strSQL &= " ,0"
+                        strSQL &= " ,0"
+                        strSQL &= " ,-1"
+                        strSQL &= " ,?"
+                        cmdOle.Parameters.AddWithValue("?", strTableID)
+                        strSQL &= " ,'" & "適時" & "'"
+                        strSQL &= " , " & lngRC.ToString
+                        strSQL &= " , " & "1"
+                        strSQL &= " ) "
+                        cmdOle.CommandText = strSQL
+                        cmdOle.ExecuteNonQuery()
+
+                        ' The row is read back by the same name and system to get the ID the
+                        ' insert assigned. If no row comes back, lngID stays 0 and the details are
+                        ' skipped.
+                        strSQL = "Select "
+                        strSQL &= " * "
+                        strSQL &= " FROM MAS_TABLEINFO"
+                        strSQL &= " WHERE 画面名等   = ?"
+                        strSQL &= " AND   システム名 = ?"
+                        cmdOle.CommandText = strSQL
+                        cmdOle.Parameters.Clear()
+                        cmdOle.Parameters.AddWithValue("?", strTableNm)
+                        cmdOle.Parameters.AddWithValue("?", If(strSystemNm, ""))
+
+                        rederOle = cmdOle.ExecuteReader()
+
+                        If rederOle.HasRows = False Then
+                        Else
+                            rederOle.Read()
+                            lngID = pIn2Number(rederOle("ID"))
+
+                        End If
+
+                        rederOle.Close()
+
+                        ' A row this method inserted always counts as a reverse row, so its
+                        ' details are built in this same pass.
+                        blnIsRivarseTable = True
+
+                    End If
+
+                    If blnIsRivarseTable = False Then
+                        strMsg = strMDBTableNm & ".は、標準(リバースでない)として登録されています."
+                        AddLog(strMsg, False, True, mMSG_INFO)
+
+                    ElseIf lngID = 0 Then
+                        strMsg = strMDBTableNm & ".は、TableIDが取得できませんでした."
+                        AddLog(strMsg, False, True, "")
+
+                    Else
+                        ' All details for this ID are deleted and then rebuilt from the SQL Server
+                        ' columns, so a rerun replaces them rather than adding to them. Rows
+                        ' inserted before an exception stay in place.
+                        strSQL = "Delete FROM MAS_TABLEDETAILES"
+                        strSQL &= " WHERE ID = " & lngID.ToString
+                        cmdOle.CommandText = strSQL
+                        cmdOle.Parameters.Clear()
+                        cmdOle.ExecuteNonQuery()
+
+                        ' The column reader from the SQL Server query stays open while the catalog
+                        ' is written, which works because the writes go through the separate
+                        ' Access connection cnMDB.
+                        Do While (reader.Read())
+
+                            '項目名
+                            strFName = pIn2String(reader("COLUMN_NAME"), False, "", False)
+
+                            intRowNo = pIn2Number(reader("column_id"))
+
+                            ' strP is empty except for primary key columns, and it decides the
+                            ' [KEY] flag written below.
+                            strP = pIn2String(reader("PK_NANE"), False, "", False).ToLower()
+                            'データタイプ
+                            strT = pIn2String(reader("DATA_TYPE"), False, "", False)
+                            intD = pIn2Number(reader("DATA_PRECISION"))
+                            intS = pIn2Number(reader("DATA_SCALE"))
+                            strDT = ""
+                            strDT = pIn2String(reader("DATA_DEFAULT"), False, "", False)
+                            strN = pIn2String(reader("NULLABLE"), False, "", False)
+                            strKR = pIn2String(reader("COMMENTS"), False, "", False)
+                            '文字列中のＣＲ、ＬＦを変換する
+                            If strKR.Length > 0 Then
+                                strKR = pReplaceDbInvalidChar(strKR, 0)
+                            End If
+                            If strKR.Length > MAX_COMMENTS Then
+                                strKR = strKR.Substring(0, 254)
+                            End If
+
+                            strSQL = " InSert Into MAS_TABLEDETAILES ( "
+                            strSQL &= "   ID"
+                            strSQL &= " , ROWNO"
+                            strSQL &= " , 表示順"
+                            strSQL &= " , 日本語名"
+                            strSQL &= " , 項目名"
+                            strSQL &= " ,[KEY]"
+                            strSQL &= " ,[INDEX]"
+                            strSQL &= " , 型"
+                            strSQL &= " , 整数桁数"
+                            strSQL &= " , 少数桁数"
+                            strSQL &= " , 長さ"
+                            strSQL &= " , 備考"
+                            strSQL &= " ,[Null値] "
+                            strSQL &= " , DomainID"
+                            strSQL &= " , REVERSE_DB"
+                            strSQL &= " , 初期値"
+                            strSQL &= " , 項目分類"
+                            strSQL &= " ) Values ("
+                            cmdOle.Parameters.Clear()
+                            strSQL &= "   " & lngID.ToString                                ' ID 
+                            strSQL &= " , " & intRowNo.ToString                             ' ROWNO,
+                            strSQL &= " , " & intRowNo.ToString                             ' 表示順,
+                            strSQL &= " ,?"                                                 ' 日本語名, 
+                            cmdOle.Parameters.AddWithValue("?", strFName)
+                            strSQL &= " ,?"                                                 ' 項目名,
+                            cmdOle.Parameters.AddWithValue("?", strFName)
+                            ' -1 is the Access True value, so a key column is flagged Yes.
+                            If strP.Length > 0 Then
+                                strSQL &= " ,-1 "                                           ' [KEY]
+                            Else
+                                strSQL &= " ,0 "
+                            End If
+                            strSQL &= " ,0"                                                 ' [INDEX],
+                            If chkTypeUpper.Checked = False Then
+                                strSQL &= " ,?"                                             ' 型,
+                                cmdOle.Parameters.AddWithValue("?", strT.Trim.ToLower())
+                            Else
+                                strSQL &= " ,?"                                             ' 型,
+                                cmdOle.Parameters.AddWithValue("?", strT.Trim.ToUpper())
+                            End If
+                            ' DATA_PRECISION is the literal 0 in the column query, so 整数桁数 and 長さ
+                            ' receive 0. 少数桁数 receives c.scale.
+                            strSQL &= " ,  " & intD.ToString                                ' 整数桁数,
+                            strSQL &= " ,  " & intS.ToString                                ' 少数桁数,
+                            strSQL &= " ,  " & intD.ToString                                ' 長さ,
+                            strSQL &= " ,?"                                                 ' 備考,
+                            cmdOle.Parameters.AddWithValue("?", strKR)
+                            If strN.ToUpper = "Y" Then
+                                strSQL &= " ,'NULL'"                                        ' [Null値] 
+                            Else
+                                strSQL &= " ,'NOT NULL'"
+                            End If
+                            strSQL &= " , 0"                                                    ' DomainID,
+                            strSQL &= " ,-1"                                                    ' REVERSE_DB,       
+                            ' DATA_DEFAULT holds the default constraint's name (df.name), not its
+                            ' expression. A column with no default constraint gets NULL here.
+                            If strDT.Length = 0 Then
+                                strSQL &= " , NULL"
+                            Else
+                                strSQL &= " ,?"
+                                cmdOle.Parameters.AddWithValue("?", pReplaceDbInvalidChar(strDT, 0))
+                            End If
+                            strSQL &= " , NULL"
+                            strSQL &= " ) "
+                            cmdOle.CommandText = strSQL
+                            cmdOle.ExecuteNonQuery()
+
+                        Loop
+
+                    End If
+
+                End If
+
+                ' The reader must be closed on every path before the next table, because the next
+                ' ExecuteReader on cmd reuses the same connection.
+                reader.Close()
+
+            Next lngRecCount
+
+
+        Catch ex As Exception
+            strMsg = "SQLServerDBtoMDBReverse.でエラーがありました."
+            strMsg = strMsg & vbCrLf & " " & ex.Message
+            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+
+            AddLog(strMsg.Replace(vbCrLf, "."), True, True, "")
+
+            strTitle = ""
+            If strTableNm.Length = 0 Then
+            Else
+                strTitle = "TB : " & strTableNm
+            End If
+            If strFName.Length = 0 Then
+            Else
+                strTitle &= "FD : " & strFName
+            End If
+
+            AddLog(strTitle, True, True, "")
+        Finally
+            ' cnMDB is Nothing when MDBConnect failed before opening, so it is checked before it
+            ' is closed.
+            If cnMDB IsNot Nothing Then
+                cnMDB.Close()
+                cnMDB.Dispose()
+            End If
+        End Try
+
+        lblMessageStatus.Visible = False
+        lblMessageCount.Visible = False
+        objProgressBar.Visible = False
+        Application.DoEvents()
+
+    End Function
+
+    ''' <summary>
+    ''' MDBに接続する.
+    ''' </summary>
+    Private Function MDBConnect(ByVal strFileFull As String, _
+                                ByRef rMDBConn As System.Data.OleDb.OleDbConnection) _
+                                As eRetCode
+        ' The file's existence is checked before the connection is opened. Each failure shows its
+        ' own message box and returns failed, so callers only need to log.
+        MDBConnect = eRetCode.failed
+
+        Dim strMsg As String = ""
+
+        lstMDBFile.Visible = False
+
+        'MDBファイルの存在確認
+        pRetVal = pChk_File(strFileFull)
+        If pRetVal = eRetCode.failed Then
+            strMsg = "指定のファイルが存在していません."
+            strMsg &= vbCrLf & "管理者に連絡してください."
+        Else
+            pRetVal = pOLEDBConnectDB(strFileFull, rMDBConn, "", "", False, "")
+            If pRetVal = eRetCode.failed Then
+                strMsg = "データベースに接続できませんでした."
+                strMsg &= vbCrLf & "管理者に連絡してください."
+            Else
+                MDBConnect = eRetCode.ok
+            End If
+        End If
+
+        If strMsg.Length = 0 Then
+            MDBConnect = eRetCode.ok
+        Else
+            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return eRetCode.failed
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' システムを取得する
+    ''' </summary>
+    Private Function MDBGetSysemList(ByVal strFileFull As String) _
+                                               As eRetCode
+        MDBGetSysemList = eRetCode.failed
+
+        Dim strMsg As String = ""
+
+        Dim cn As System.Data.OleDb.OleDbConnection = Nothing
+        Dim cmd As New System.Data.OleDb.OleDbCommand()
+        Dim reader As System.Data.OleDb.OleDbDataReader = Nothing
+
+        Dim strSQL As String = ""
+
+        Dim strFileWork As String = ""
+        Dim strWork As String = ""
+
+        lstSystem.Items.Clear()
+
+        pRetVal = MDBConnect(strFileFull, cn)
+        If pRetVal = eRetCode.failed Then
+        Else
+
+            Try
+                cmd.Connection = cn
+                strSQL = "SELECT "
+                strSQL &= " * "
+                strSQL &= " FROM MAS_SYSTEM"
+                ' Systems flagged 出力しない are left out of the list.
+                strSQL &= " WHERE 出力しない = false"
+                strSQL &= " ORDER BY システム名"
+
+                cmd.CommandText = strSQL
+
+                reader = cmd.ExecuteReader()
+                If reader.HasRows = False Then
+                Else
+                    Do While (reader.Read())
+                        lstSystem.Items.Add(pIn2String(reader("システム名"), False, "", False))
+                    Loop
+
+                    MDBGetSysemList = eRetCode.ok
+
+                    'ListBox へ
+                    strFileWork = txtMDBFile.Text.Trim
+                    ' The list entry is the file name, a tab, mSPACE100 and then the full path.
+                    strWork = strFileWork & vbTab & mSPACE100 & txtMDBFull.Text
+                    pAddListBoxItem(strWork, lstMDBFile, True, False, True, False, False, False, True)
+
+                End If
+                reader.Close()
+
+                ' An empty system list sets strMsg, so the function ends failed and shows a
+                ' message box even though the query itself worked.
+                If lstSystem.Items.Count = 0 Then
+                    strMsg = "リバース先のシステムがありませんでした."
+                    AddLog(strMsg, True, True, "")
+
+                    AddLog(txtMDBFile.Text.Trim, False, True, "")
+
+                Else
+                    AddLog(txtMDBFile.Text.Trim & "に接続しました.", True, False, "")
+
+                    MDBGetSysemList = eRetCode.ok
+                End If
+
+            Catch ex As Exception
+                ' The message is upper-cased before the search for MAS_SYSTEM. When it also
+                ' contains "見つかり", the table is missing and the file is reported as not being a
+                ' catalog file.
+                strMsg = ex.Message.ToUpper()
+                Dim strWk As String = ""
+                If strMsg.IndexOf("MAS_SYSTEM") > -1 Then
+                    If strMsg.IndexOf("見つかり") > -1 Then
+                        strWk = "TableEditorのファイルではないようです."
+                    End If
+                End If
+
+                If strWk.Length = 0 Then
+                    strMsg = "MDBGetSysemList.でエラーがありました."
+                    strMsg = strMsg & vbCrLf & " " & ex.Message
+                Else
+                    strMsg = strWk
+                End If
+
+                AddLog(strMsg.Replace(vbCrLf, "."), True, True, "")
+                AddLog(txtMDBFile.Text.Trim, False, True, "")
+
+            Finally
+                ' This is reached only after MDBConnect succeeded, so cn is set here.
+                cn.Close()
+                cn.Dispose()
+            End Try
+
+        End If
+
+        ' The result is ok only when no message was set. An exception or an empty list both end up
+        ' in a message box as well as in the log.
+        If strMsg.Length = 0 Then
+            MDBGetSysemList = eRetCode.ok
+        Else
+            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return eRetCode.failed
+        End If
+
+    End Function
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+End Class
