@@ -594,6 +594,5 @@ EXIT_PROC:
             AddLog(strMsg.Replace(vbNewLine, ""), True, True, "")
             AddLog(strHOSTNAME & " : " & strDBUSERID, False, False, "")
         End Try
-        SQLServerDbConnection = eRetCode.OK
     End Function
 End Class
