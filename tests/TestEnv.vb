@@ -99,4 +99,69 @@ Public Module TestEnv
         End Using
     End Sub
 
+    Private mbolShop As Boolean = False
+    Private mbolSales As Boolean = False
+
+    ''' <summary>
+    ''' The MariaDB schema "shop": two tables with keys, comments and defaults, and a few rows.
+    ''' </summary>
+    Public Sub EnsureShop()
+        If mbolShop Then Exit Sub
+        MySqlExec("", "DROP DATABASE IF EXISTS shop", "CREATE DATABASE shop CHARACTER SET utf8mb4")
+        MySqlExec("shop",
+            "CREATE TABLE m_item (item_id INT NOT NULL PRIMARY KEY COMMENT '品目ID', name VARCHAR(40) NOT NULL DEFAULT 'none' COMMENT '品名', price DECIMAL(10,2) NULL, memo TEXT NULL) COMMENT = '品目マスタ'",
+            "CREATE TABLE t_order (order_no INT NOT NULL, line_no INT NOT NULL, item_id INT NOT NULL, qty INT NOT NULL DEFAULT 1, ordered DATETIME NULL, PRIMARY KEY (order_no, line_no))",
+            "INSERT INTO m_item (item_id, name) VALUES (1, 'pen'), (2, 'ink'), (3, 'pad')",
+            "INSERT INTO t_order (order_no, line_no, item_id) VALUES (1, 1, 1), (1, 2, 3)")
+        mbolShop = True
+    End Sub
+
+    ''' <summary>
+    ''' The PostgreSQL database "sales": two tables with keys, comments and defaults, and a few rows.
+    ''' </summary>
+    Public Sub EnsureSales()
+        If mbolSales Then Exit Sub
+        PgExec("postgres", "DROP DATABASE IF EXISTS sales", "CREATE DATABASE sales")
+        PgExec("sales",
+            "CREATE TABLE m_customer (customer_id integer PRIMARY KEY, name character varying(50) NOT NULL DEFAULT 'nobody', rate numeric(5,2))",
+            "COMMENT ON TABLE m_customer IS '顧客マスタ'",
+            "COMMENT ON COLUMN m_customer.name IS '顧客名'",
+            "CREATE TABLE t_sale (sale_no integer NOT NULL, line_no integer NOT NULL, customer_id integer, amount numeric(12,0) DEFAULT 0, note text, PRIMARY KEY (sale_no, line_no))",
+            "INSERT INTO m_customer (customer_id) VALUES (1), (2)",
+            "INSERT INTO t_sale (sale_no, line_no, customer_id) VALUES (1, 1, 1), (1, 2, 2), (2, 1, 1)",
+            "ANALYZE")
+        mbolSales = True
+    End Sub
+
+    ''' <summary>
+    ''' drabeTix, started with empty settings and connected to a MariaDB schema through the MySQL panel.
+    ''' </summary>
+    Public Function DrabeTixOnMySql(ByVal strSchema As String, Optional ByVal strPassword As String = Nothing) As FormDriver
+        ClearSettings("drabeTix")
+        Dim d As New FormDriver(New drabeTix.frmDBtoTb())
+        d.Click("rdoMySQL")
+        d.Type("txtMySQLHostName", "127.0.0.1")
+        d.Type("txtMySQLPort", MySqlPort)
+        d.Type("txtMySQLUserName", "tester")
+        d.Type("txtMySQLPassword", If(strPassword, Password))
+        d.Type("txtMySQLSchema", strSchema)
+        d.Click("cmdMySQLConnect")
+        Return d
+    End Function
+
+    ''' <summary>
+    ''' evbeTec, started with empty settings and connected to a PostgreSQL database.
+    ''' </summary>
+    Public Function EvbeTecOnPg(ByVal strDatabase As String, Optional ByVal strPassword As String = Nothing) As FormDriver
+        ClearSettings("evbeTec")
+        Dim d As New FormDriver(New evbeTec.frmPostgreSQLtoTB())
+        d.Type("txtNpgSQLHostName", "127.0.0.1")
+        d.Type("txtNpgSQLPort", PgPort)
+        d.Type("txtNpgSQLUserName", "tester")
+        d.Type("txtNpgSQLPassword", If(strPassword, Password))
+        d.Type("txtNpgSQLDbName", strDatabase)
+        d.Click("cmdPostgreSQLConnect")
+        Return d
+    End Function
+
 End Module

@@ -512,7 +512,7 @@ Partial Public Class frmDBtoTb
         Dim files As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
         ' Only an initial value. It is overwritten from the dropped path before it is read.
-        Dim att As IO.FileAttributes = IO.File.GetAttributes("C:\")
+        Dim att As IO.FileAttributes = IO.FileAttributes.Normal
         Dim strMsg As String = "フォルダは追加できません."
         Dim strExtend As String = ""
         Dim intAdd As Integer = 0

@@ -460,7 +460,7 @@ Public Class frmPostgreSQLtoTB
     ' Only one dropped item is accepted. It must not be a folder and must have the extension mdb
     ' in any letter case. strMsg starts as the folder message for that case.
     Dim strFileName() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
-    Dim attr As FileAttributes = (File.GetAttributes("C:\"))
+    Dim attr As FileAttributes = FileAttributes.Normal
     Dim strMsg As String = "フォルダは追加できません."
     Dim strExec As String = ""
     Dim intGet As Integer = 0
