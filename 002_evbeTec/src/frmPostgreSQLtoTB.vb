@@ -1579,7 +1579,7 @@ Public Class frmPostgreSQLtoTB
                   If strAddCommt.Length = 0 Then
                     strSQL &= " ,'Reverse : " & SqlText(strTmp) & "'"
                   Else
-                    strSQL &= " ,'" & strAddCommt & "'"
+                    strSQL &= " ,'" & SqlText(strAddCommt) & "'"
                   End If
                   strSQL &= " ,'Server'"                                        '格納先.PostgreSQLは、Server
                   strSQL &= " ,'PostgreSQL'"                                    'ファイル種別
@@ -1739,7 +1739,7 @@ Public Class frmPostgreSQLtoTB
                     strSQL &= " ,  " & intDIGIT.ToString              '長さ(Integer)
                     strSQL &= " ,  " & intDIGIT_K.ToString            '少数部(小数点)
                     strSQL &= " ,  " & intDIGIT.ToString              'length same
-                    strSQL &= " ,'" & strCOMMENTS & "'"           'Remark
+                    strSQL &= " ,'" & SqlText(strCOMMENTS) & "'"           'Remark
                     ' information_schema reports IS_NULLABLE as "YES" or "NO".
                     If strNULLABLE.ToUpper = "YES" Then
                       strSQL &= " ,'NULL'"                         'NULL
@@ -1752,7 +1752,7 @@ Public Class frmPostgreSQLtoTB
                     If strDATA_DEFAULT.Length = 0 Then
                       strSQL &= " , NULL"                 'Default
                     Else
-                      strSQL &= " ,'" & basComm.pReplaceDbInvalidChar(strDATA_DEFAULT, 0) & "'"         '初期値
+                      strSQL &= " ,'" & SqlText(basComm.pReplaceDbInvalidChar(strDATA_DEFAULT, 0)) & "'"         '初期値
                     End If
                     strSQL &= " , NULL"                 '項目分類
                     strSQL &= " ) "
