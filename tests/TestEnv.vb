@@ -164,4 +164,41 @@ Public Module TestEnv
         Return d
     End Function
 
+    Private mbolScott As Boolean = False
+
+    ''' <summary>
+    ''' The MariaDB database "scott", standing for an Oracle schema: the dictionary views of the
+    ''' Oracle stand-in, a table with a primary key and one with only a unique index, with comments,
+    ''' defaults and a second, non-unique index.
+    ''' </summary>
+    Public Sub EnsureScott()
+        If mbolScott Then Exit Sub
+        MySqlExec("", "DROP DATABASE IF EXISTS scott", "CREATE DATABASE scott")
+        Dim strViews As String = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "stubs", "Oracle.ManagedDataAccess", "dictionary.sql"))
+        strViews = String.Join(vbLf, strViews.Split(CChar(vbLf)).Where(Function(s) Not s.StartsWith("--")))
+        MySqlExec("scott", strViews.Split(";"c).Where(Function(s) s.Trim() <> "").ToArray())
+        MySqlExec("scott",
+            "CREATE TABLE dept (deptno INT NOT NULL PRIMARY KEY, dname VARCHAR(14) NOT NULL DEFAULT 'none' COMMENT '部署名', loc VARCHAR(13)) COMMENT = '部署'",
+            "CREATE TABLE emp (empno INT NOT NULL, ename VARCHAR(10), sal DECIMAL(7,2) DEFAULT 0, deptno INT, UNIQUE KEY emp_uk (empno), KEY emp_dept_ix (deptno, ename))",
+            "INSERT INTO dept VALUES (10, 'ACCOUNTING', 'NEW YORK'), (20, 'RESEARCH', 'DALLAS')",
+            "INSERT INTO emp VALUES (7369, 'SMITH', 800, 20), (7499, 'ALLEN', 1600, 10), (7521, 'WARD', 1250, 10)")
+        mbolScott = True
+    End Sub
+
+    ''' <summary>
+    ''' drabeTix, started with empty settings and connected through its Oracle panel (the Oracle
+    ''' stand-in) to the instance strInstance of the test MariaDB server.
+    ''' </summary>
+    Public Function DrabeTixOnOracle(ByVal strInstance As String, Optional ByVal strPassword As String = Nothing) As FormDriver
+        ClearSettings("drabeTix")
+        Dim d As New FormDriver(New drabeTix.frmDBtoTb())
+        d.Type("txtOraHostName", "127.0.0.1")
+        d.Type("txtOraPort", MySqlPort)
+        d.Type("txtOraInstance", strInstance)
+        d.Type("txtOraUserName", "tester")
+        d.Type("txtOraPassword", If(strPassword, Password))
+        d.Click("cmdOraConnect")
+        Return d
+    End Function
+
 End Module
