@@ -52,6 +52,15 @@ Public Class FormDriver
         Ctl(Of Control)(strName).Text = strText
     End Sub
 
+    ''' <summary>
+    ''' Types each value into the field of the same place in strNames.
+    ''' </summary>
+    Public Sub Fill(ByVal strNames() As String, ParamArray strValues() As String)
+        For i As Integer = 0 To strNames.Length - 1
+            Type(strNames(i), strValues(i))
+        Next
+    End Sub
+
     Public Sub Click(ByVal strName As String)
         CObj(Ctl(Of Control)(strName)).PerformClick()
         Application.DoEvents()

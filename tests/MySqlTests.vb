@@ -58,10 +58,7 @@ Public Class MySqlTests
         Using d As New FormDriver(New drabeTix.frmDBtoTb())
             d.Click("rdoMySQL")
             For Each c In cases
-                Dim fields() As String = {"txtMySQLHostName", "txtMySQLPort", "txtMySQLUserName", "txtMySQLPassword", "txtMySQLSchema"}
-                For i As Integer = 0 To 4
-                    d.Type(fields(i), c(i + 1))
-                Next
+                d.Fill(MySqlFields, c.Skip(1).ToArray())
                 d.Messages.Clear()
                 d.Click("cmdMySQLConnect")
                 Assert.Equal(c(0), Assert.Single(d.Messages))

@@ -51,10 +51,7 @@ Public Class OracleTests
         ClearSettings("drabeTix")
         Using d As New FormDriver(New drabeTix.frmDBtoTb())
             For Each c In cases
-                Dim fields() As String = {"txtOraHostName", "txtOraPort", "txtOraInstance", "txtOraUserName", "txtOraPassword"}
-                For i As Integer = 0 To 4
-                    d.Type(fields(i), c(i + 1))
-                Next
+                d.Fill(OraFields, c.Skip(1).ToArray())
                 d.Messages.Clear()
                 d.Click("cmdOraConnect")
                 Assert.Equal(c(0), Assert.Single(d.Messages))

@@ -54,10 +54,7 @@ Public Class PostgreSqlTests
         ClearSettings("evbeTec")
         Using d As New FormDriver(New evbeTec.frmPostgreSQLtoTB())
             For Each c In cases
-                Dim fields() As String = {"txtNpgSQLHostName", "txtNpgSQLPort", "txtNpgSQLUserName", "txtNpgSQLPassword", "txtNpgSQLDbName"}
-                For i As Integer = 0 To 4
-                    d.Type(fields(i), c(i + 1))
-                Next
+                d.Fill(PgFields, c.Skip(1).ToArray())
                 d.Messages.Clear()
                 d.Click("cmdPostgreSQLConnect")
                 Assert.Equal(c(0), Assert.Single(d.Messages))

@@ -8,10 +8,7 @@ Public Class SqlServerTests
         ClearSettings("drabeTix")
         Dim d As New FormDriver(New drabeTix.frmDBtoTb())
         d.Click("rdoSQLServer")
-        Dim fields() As String = {"txtSQLServerHostName", "txtSQLServerPort", "txtSQLServerDBname", "txtSQLServerUserName", "txtSQLServerPassword"}
-        For i As Integer = 0 To 4
-            d.Type(fields(i), strFields(i))
-        Next
+        d.Fill(SqlServerFields, strFields)
         d.Click("cmdSQLServerConnect")
         Return d
     End Function

@@ -8,6 +8,12 @@ Public Module TestEnv
     Public ReadOnly MySqlPort As String = Environment.GetEnvironmentVariable("BACKEND_MYSQL_PORT")
     Public ReadOnly PgPort As String = Environment.GetEnvironmentVariable("BACKEND_PG_PORT")
 
+    ' The connection fields of each panel, in the order the tests fill them.
+    Public ReadOnly MySqlFields() As String = {"txtMySQLHostName", "txtMySQLPort", "txtMySQLUserName", "txtMySQLPassword", "txtMySQLSchema"}
+    Public ReadOnly PgFields() As String = {"txtNpgSQLHostName", "txtNpgSQLPort", "txtNpgSQLUserName", "txtNpgSQLPassword", "txtNpgSQLDbName"}
+    Public ReadOnly OraFields() As String = {"txtOraHostName", "txtOraPort", "txtOraInstance", "txtOraUserName", "txtOraPassword"}
+    Public ReadOnly SqlServerFields() As String = {"txtSQLServerHostName", "txtSQLServerPort", "txtSQLServerDBname", "txtSQLServerUserName", "txtSQLServerPassword"}
+
     ''' <summary>
     ''' The settings folder of one program, emptied.
     ''' </summary>
@@ -140,11 +146,7 @@ Public Module TestEnv
         ClearSettings("drabeTix")
         Dim d As New FormDriver(New drabeTix.frmDBtoTb())
         d.Click("rdoMySQL")
-        d.Type("txtMySQLHostName", "127.0.0.1")
-        d.Type("txtMySQLPort", MySqlPort)
-        d.Type("txtMySQLUserName", "tester")
-        d.Type("txtMySQLPassword", If(strPassword, Password))
-        d.Type("txtMySQLSchema", strSchema)
+        d.Fill(MySqlFields, "127.0.0.1", MySqlPort, "tester", If(strPassword, Password), strSchema)
         d.Click("cmdMySQLConnect")
         Return d
     End Function
@@ -155,11 +157,7 @@ Public Module TestEnv
     Public Function EvbeTecOnPg(ByVal strDatabase As String, Optional ByVal strPassword As String = Nothing) As FormDriver
         ClearSettings("evbeTec")
         Dim d As New FormDriver(New evbeTec.frmPostgreSQLtoTB())
-        d.Type("txtNpgSQLHostName", "127.0.0.1")
-        d.Type("txtNpgSQLPort", PgPort)
-        d.Type("txtNpgSQLUserName", "tester")
-        d.Type("txtNpgSQLPassword", If(strPassword, Password))
-        d.Type("txtNpgSQLDbName", strDatabase)
+        d.Fill(PgFields, "127.0.0.1", PgPort, "tester", If(strPassword, Password), strDatabase)
         d.Click("cmdPostgreSQLConnect")
         Return d
     End Function
@@ -192,11 +190,7 @@ Public Module TestEnv
     Public Function DrabeTixOnOracle(ByVal strInstance As String, Optional ByVal strPassword As String = Nothing) As FormDriver
         ClearSettings("drabeTix")
         Dim d As New FormDriver(New drabeTix.frmDBtoTb())
-        d.Type("txtOraHostName", "127.0.0.1")
-        d.Type("txtOraPort", MySqlPort)
-        d.Type("txtOraInstance", strInstance)
-        d.Type("txtOraUserName", "tester")
-        d.Type("txtOraPassword", If(strPassword, Password))
+        d.Fill(OraFields, "127.0.0.1", MySqlPort, strInstance, "tester", If(strPassword, Password))
         d.Click("cmdOraConnect")
         Return d
     End Function
