@@ -33,15 +33,18 @@ Public Module TestEnv
         Mono.Data.Sqlite.SqliteConnection.CreateFile(strFile)
         CatalogExec(strFile, strSchema)
         For Each strSystem As String In strSystems
-            CatalogExec(strFile, "INSERT INTO MAS_SYSTEM VALUES ('" & strSystem.TrimStart("-"c) & "', " & If(strSystem.StartsWith("-"), "-1", "0") & ")")
+            CatalogExec(strFile, "INSERT INTO MAS_SYSTEM VALUES (?, ?)", strSystem.TrimStart("-"c), If(strSystem.StartsWith("-"), -1, 0))
         Next
         Return strFile
     End Function
 
-    Public Sub CatalogExec(ByVal strFile As String, ByVal strSQL As String)
+    Public Sub CatalogExec(ByVal strFile As String, ByVal strSQL As String, ParamArray values() As Object)
         Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & strFile)
             conn.Open()
             Using cmd As New Mono.Data.Sqlite.SqliteCommand(strSQL, conn)
+                For Each value As Object In values
+                    cmd.Parameters.Add(New Mono.Data.Sqlite.SqliteParameter() With {.Value = value})
+                Next
                 cmd.ExecuteNonQuery()
             End Using
         End Using
