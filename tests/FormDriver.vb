@@ -66,6 +66,15 @@ Public Class FormDriver
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Names the catalog in the MDB fields and presses the system-list button.
+    ''' </summary>
+    Public Sub OpenCatalog(ByVal strMdb As String)
+        Type("txtMDBFile", IO.Path.GetFileName(strMdb))
+        Type("txtMDBFull", strMdb)
+        Click("cmdGetMDBSystemList")
+    End Sub
+
     Public Function Items(ByVal strName As String) As List(Of String)
         Return Ctl(Of ListBox)(strName).Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToList()
     End Function

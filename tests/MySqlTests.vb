@@ -11,9 +11,7 @@ Public Class MySqlTests
         EnsureShop()
         rMdb = MakeCatalog("SHOP")
         Dim d As FormDriver = DrabeTixOnMySql("shop")
-        d.Type("txtMDBFile", IO.Path.GetFileName(rMdb))
-        d.Type("txtMDBFull", rMdb)
-        d.Click("cmdGetMDBSystemList")
+        d.OpenCatalog(rMdb)
         d.Ctl(Of ListBox)("lstSystem").SelectedIndex = 0
         Return d
     End Function

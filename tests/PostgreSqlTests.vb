@@ -11,9 +11,7 @@ Public Class PostgreSqlTests
         EnsureSales()
         rMdb = MakeCatalog("SALES")
         Dim d As FormDriver = EvbeTecOnPg("sales")
-        d.Type("txtMDBFile", IO.Path.GetFileName(rMdb))
-        d.Type("txtMDBFull", rMdb)
-        d.Click("cmdGetMDBSystemList")
+        d.OpenCatalog(rMdb)
         d.Ctl(Of ListBox)("lstSystem").SelectedIndex = 0
         Return d
     End Function
