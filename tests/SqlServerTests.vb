@@ -42,4 +42,28 @@ Public Class SqlServerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PortOtherThan1433IsTheOneConnectedTo()
+        Dim listener As Net.Sockets.TcpListener = Nothing
+        Dim rnd As New Random()
+        Do
+            Try
+                listener = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, rnd.Next(2000, 10000))
+                listener.Start()
+            Catch ex As Net.Sockets.SocketException
+                listener = Nothing
+            End Try
+        Loop While listener Is Nothing
+        ' The listener speaks no SQL Server protocol: it takes the connection and closes it.
+        Dim arrived = listener.AcceptTcpClientAsync().ContinueWith(Sub(t) t.Result.Close())
+        Try
+            Dim strPort As String = CType(listener.LocalEndpoint, Net.IPEndPoint).Port.ToString()
+            Using d As FormDriver = OnSqlServerPanel("127.0.0.1", strPort, "db", "sa", "pw")
+                Assert.True(arrived.Wait(5000))
+            End Using
+        Finally
+            listener.Stop()
+        End Try
+    End Sub
+
 End Class

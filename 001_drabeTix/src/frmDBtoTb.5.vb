@@ -572,7 +572,7 @@ EXIT_PROC:
            CDbl(strDBPORT) = 1433 Then
             strConectionString = " Data Source      = " & strHOSTNAME
         Else
-            strConectionString = " Data Source      = (" & strHOSTNAME & "," & strDBPORT & ") "
+            strConectionString = " Data Source      = " & strHOSTNAME & "," & strDBPORT
         End If
         strConectionString &= ";User ID         = " & strDBUSERID
         strConectionString &= ";Password        = " & strDBPASSWORD
