@@ -105,6 +105,13 @@ Public Class FormDriver
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' What the program's last step left in its library's pRetVal: "ok" or "failed".
+    ''' </summary>
+    Public Function ReturnCode() As String
+        Return Form.GetType().Assembly.GetType("aldafenLib.basComm").GetField("pRetVal").GetValue(Nothing).ToString()
+    End Function
+
     Public Function LogHas(ByVal strPart As String) As Boolean
         Return Items("lstLog").Any(Function(s) s.Contains(strPart))
     End Function

@@ -26,7 +26,8 @@ Public Class MySqlTests
             Assert.False(d.Ctl(Of Panel)("panSelect").Enabled)
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
             Dim strEntry As String = Assert.Single(d.Items("lstMySQLDbList"))
-            Assert.Equal({"127.0.0.1", "shop", "tester", Password, MySqlPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
+            ' The password is not kept in the entry, which is saved as plain text.
+            Assert.Equal({"127.0.0.1", "shop", "tester", "", MySqlPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
         End Using
     End Sub
 
@@ -66,15 +67,18 @@ Public Class MySqlTests
     End Sub
 
     <Fact>
-    Public Sub DoubleClickingASavedConnectionFillsTheFieldsAndConnects()
+    Public Sub DoubleClickingASavedConnectionFillsTheFieldsAndAsksForThePassword()
         EnsureShop()
         Using d As FormDriver = DrabeTixOnMySql("shop")
             d.Click("cmdDisConnect")
             d.Click("cmdMySQLClear")
             d.Click("cmdMySQLOpenDBlist")
             d.DoubleClickItem("lstMySQLDbList", "shop")
-            Assert.Equal({"127.0.0.1", MySqlPort, "tester", Password, "shop"},
+            Assert.Equal("Password.が未設定です.", Assert.Single(d.Messages))
+            Assert.Equal({"127.0.0.1", MySqlPort, "tester", "", "shop"},
                          {d.Text("txtMySQLHostName"), d.Text("txtMySQLPort"), d.Text("txtMySQLUserName"), d.Text("txtMySQLPassword"), d.Text("txtMySQLSchema")})
+            d.Type("txtMySQLPassword", Password)
+            d.Click("cmdMySQLConnect")
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
             Assert.Equal(2, d.Items("lstLog").Where(Function(s) s.Contains("MySQL.に接続しました.")).Count())
         End Using
@@ -102,6 +106,7 @@ Public Class MySqlTests
             d.Click("cmdReverse")
             d.Click("cmdReverse")
             Assert.Equal({"リバースを開始します.", "リバースを開始します."}, d.Messages)
+            Assert.Equal("ok", d.ReturnCode())
         End Using
         Dim tables = CatalogRows(strMdb, "SELECT * FROM MAS_TABLEINFO ORDER BY 画面名等")
         Assert.Equal({"m_item", "t_order"}, tables.Select(Function(r) CStr(r("テーブル名"))))
@@ -155,6 +160,37 @@ Public Class MySqlTests
     End Sub
 
     <Fact>
+    Public Sub SummaryAndHistoryTablesAreClassifiedByTheirPrefix()
+        MySqlExec("", "DROP DATABASE IF EXISTS kinds", "CREATE DATABASE kinds")
+        MySqlExec("kinds", "CREATE TABLE sum_sales (id INT)", "CREATE TABLE his_orders (id INT)")
+        Dim strMdb As String = MakeCatalog("KINDS")
+        Using d As FormDriver = DrabeTixOnMySql("kinds")
+            d.OpenCatalog(strMdb)
+            d.Ctl(Of ListBox)("lstSystem").SelectedIndex = 0
+            d.Click("cmdReverse")
+        End Using
+        Dim tables = CatalogRows(strMdb, "SELECT * FROM MAS_TABLEINFO ORDER BY 画面名等")
+        Assert.Equal({"履歴", "集計データ"}, tables.Select(Function(r) CStr(r("分類"))))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedReverseLeavesTheFormReadyForTheNext()
+        Dim strMdb As String = Nothing
+        Using d As FormDriver = ReadyToReverse(strMdb)
+            ' The catalog's column table is away while the first run writes, and back for the second.
+            CatalogExec(strMdb, "ALTER TABLE MAS_TABLEDETAILES RENAME TO DETAILES_AWAY")
+            d.Click("cmdReverse")
+            CatalogExec(strMdb, "ALTER TABLE DETAILES_AWAY RENAME TO MAS_TABLEDETAILES")
+            d.Click("cmdReverse")
+            Assert.Equal("ok", d.ReturnCode())
+            IO.File.Delete(strMdb)
+            d.Click("cmdReverse")
+            Assert.Equal({"リバースを開始します.", "MySQLDBtoMDBReverse.でエラーがありました." & vbNewLine & " テーブル 'MAS_TABLEDETAILES' が見つかりません.",
+                          "リバースを開始します.", "リバースを開始します.", "指定のファイルが存在していません." & vbCrLf & "管理者に連絡してください."}, d.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATableRegisteredAsStandardKeepsItsDetails()
         Dim strMdb As String = Nothing
         Using d As FormDriver = ReadyToReverse(strMdb)
@@ -173,7 +209,7 @@ Public Class MySqlTests
     Public Sub ReverseChecksTheSystemChoiceAndTheAddedText()
         Dim cases As New Dictionary(Of String, String()) From {
             {"追加文字が未設定です.", {"", "後に"}},
-            {"「後に」の文字には、_ が必要です.", {"@", "後に"}},
+            {"「後に」の文字には、_ が必要です.", {"rv", "後に"}},
             {"追加文字は、10文字以内で.", {"_abcdefghij", "後に"}},
             {"「前に」で、最初の文字に _ は使えません.", {"_rv", "前に"}},
             {"「後に」で、後ろの最後の文字に _ は使えません.", {"rv_", "後に"}}}

@@ -14,7 +14,7 @@ Public Class OracleTests
             Assert.False(d.Ctl(Of Panel)("panSelect").Enabled)
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
             Dim strEntry As String = Assert.Single(d.Items("lstOraDbList"))
-            Assert.Equal({"127.0.0.1", "tester", Password, "scott", MySqlPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
+            Assert.Equal({"127.0.0.1", "tester", "", "scott", MySqlPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
 
             d.Click("cmdDisConnect")
             Assert.True(d.LogHas("Oracle.接続を解除しました."))
@@ -22,8 +22,11 @@ Public Class OracleTests
             d.Click("cmdOraClear")
             d.Click("cmdOraOpenDBlist")
             d.DoubleClickItem("lstOraDbList", "scott")
-            Assert.Equal({"127.0.0.1", MySqlPort, "scott", "tester", Password},
+            Assert.Equal("Password.が未設定です.", Assert.Single(d.Messages))
+            Assert.Equal({"127.0.0.1", MySqlPort, "scott", "tester", ""},
                          {d.Text("txtOraHostName"), d.Text("txtOraPort"), d.Text("txtOraInstance"), d.Text("txtOraUserName"), d.Text("txtOraPassword")})
+            d.Type("txtOraPassword", Password)
+            d.Click("cmdOraConnect")
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
         End Using
     End Sub
@@ -74,6 +77,7 @@ Public Class OracleTests
             d.Click("cmdReverse")
             d.Click("cmdReverse")
             Assert.Equal({"リバースを開始します.", "リバースを開始します."}, d.Messages)
+            Assert.Equal("ok", d.ReturnCode())
         End Using
         Dim tables = CatalogRows(strMdb, "SELECT * FROM MAS_TABLEINFO ORDER BY 画面名等")
         Assert.Equal({"tester_dept", "tester_emp"}, tables.Select(Function(r) CStr(r("テーブル名"))))

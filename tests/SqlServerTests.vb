@@ -17,7 +17,7 @@ Public Class SqlServerTests
     Public Sub InputChecksNameTheMissingOrWrongField()
         Dim cases()() As String = {
             New String() {"Host Name.が未設定です.", "", "1433", "db", "u", "p"},
-            New String() {"Port.が正しくありません.", "127.0.0.1", "10000", "db", "u", "p"},
+            New String() {"Port.が正しくありません.", "127.0.0.1", "70000", "db", "u", "p"},
             New String() {"DB Name.が未設定です.", "127.0.0.1", "1433", "", "u", "p"},
             New String() {"User Name.が未設定です.", "127.0.0.1", "1433", "db", "", "p"},
             New String() {"Password.が未設定です.", "127.0.0.1", "1433", "db", "u", ""},

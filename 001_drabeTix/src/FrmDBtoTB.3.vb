@@ -25,7 +25,7 @@ Partial Public Class frmDBtoTb
             If strHostName.Length = 0 Then
                 msg = "Host Name.が未設定です."
                 txtOraHostName.Focus()
-            ElseIf strPort = 0 Then
+            ElseIf strPort = 0 And txtOraPort.Text.Trim.Length = 0 Then
                 msg = "Port.が未設定です."
                 txtOraPort.Focus()
             ElseIf strPort = 0 And txtOraPort.Text.Trim.Length > 0 Then
@@ -77,7 +77,7 @@ Partial Public Class frmDBtoTb
             If strHostName.Length = 0 Then
                 msg = "Host Name.が未設定です."
                 txtMySQLHostName.Focus()
-            ElseIf strPort = 0 Then
+            ElseIf strPort = 0 And txtMySQLPort.Text.Trim.Length = 0 Then
                 msg = "Port.が未設定です."
                 txtMySQLPort.Focus()
             ElseIf strPort = 0 And txtMySQLPort.Text.Trim.Length > 0 Then
@@ -129,7 +129,7 @@ Partial Public Class frmDBtoTb
             If strHostName.Length = 0 Then
                 msg = "Host Name.が未設定です."
                 txtSQLServerHostName.Focus()
-            ElseIf strPort > 9999 And txtSQLServerPort.Text.Trim.Length > 0 Then
+            ElseIf strPort > 65535 And txtSQLServerPort.Text.Trim.Length > 0 Then
                 msg = "Port.が正しくありません."
                 txtSQLServerPort.Focus()
             ElseIf strPort < 0 And txtSQLServerPort.Text.Trim.Length > 0 Then
@@ -557,17 +557,17 @@ Partial Public Class frmDBtoTb
         Dim strBunrui As String = "その他"
 
         strTableNm = strTableNm.ToUpper
-        If strTableNm.IndexOf("M_") > -1 OrElse strTableNm.IndexOf("MAS_") > -1 Then
+        If strTableNm.IndexOf("M_") = 0 OrElse strTableNm.IndexOf("MAS_") = 0 Then
             strBunrui = "マスタ"
-        ElseIf strTableNm.IndexOf("KBN_") > -1 OrElse strTableNm.IndexOf("K_") > -1 Then
+        ElseIf strTableNm.IndexOf("KBN_") = 0 OrElse strTableNm.IndexOf("K_") = 0 Then
             strBunrui = "区分"
-        ElseIf strTableNm.IndexOf("INI_") > -1 OrElse strTableNm.IndexOf("PARA_") > -1 Then
+        ElseIf strTableNm.IndexOf("INI_") = 0 OrElse strTableNm.IndexOf("PARA_") = 0 Then
             strBunrui = "管理データ"
-        ElseIf strTableNm.IndexOf("S_") > -1 OrElse strTableNm.IndexOf("SUM_") > -1 Then
+        ElseIf strTableNm.IndexOf("S_") = 0 OrElse strTableNm.IndexOf("SUM_") = 0 Then
             strBunrui = "集計データ"
-        ElseIf strTableNm.IndexOf("T_") > -1 OrElse strTableNm.IndexOf("TRN") > -1 Then
+        ElseIf strTableNm.IndexOf("T_") = 0 OrElse strTableNm.IndexOf("TRN") = 0 Then
             strBunrui = "トランザクション"
-        ElseIf strTableNm.IndexOf("R_") > -1 OrElse strTableNm.IndexOf("HIS_") > -1 Then
+        ElseIf strTableNm.IndexOf("R_") = 0 OrElse strTableNm.IndexOf("HIS_") = 0 Then
             strBunrui = "履歴"
         Else
             strBunrui = "その他"
@@ -592,7 +592,8 @@ Partial Public Class frmDBtoTb
 
         strEntry = pAddRightSpace(strHostName, 20)
         strEntry = strEntry & vbTab & strUserName
-        strEntry = strEntry & vbTab & mSPACE100 & strPassWord
+        ' The password field stays empty: the list is saved as plain text.
+        strEntry = strEntry & vbTab & mSPACE100
         strEntry = strEntry & vbTab & mSPACE100 & strInstance
         strEntry = strEntry & vbTab & mSPACE100 & strPort.ToString
 

@@ -470,7 +470,8 @@ Partial Public Class frmDBtoTb
         End If
 
         Try
-            Dim brush As Brush = New SolidBrush(lstLog.ForeColor)
+            Dim foreBrush As New SolidBrush(lstLog.ForeColor)
+            Dim brush As Brush = foreBrush
             ' Items must be strings, and AddLog only ever adds strings.
             Dim targetText As String = CType(lstLog.Items(e.Index), String)
 
@@ -488,6 +489,7 @@ Partial Public Class frmDBtoTb
 
             e.Graphics.DrawString(CType(lstLog.Items(e.Index), String), e.Font, brush, New RectangleF(CType(e.Bounds.X, Single), CType(e.Bounds.Y, Single), CType(e.Bounds.Width, Single), CType(e.Bounds.Height, Single)))
             e.DrawFocusRectangle()
+            foreBrush.Dispose()
         Catch ex As Exception
 
         End Try
@@ -631,10 +633,10 @@ Partial Public Class frmDBtoTb
                 ' Checks run in this order and only the first failure is reported: empty, no "_",
                 ' longer than 10 after trimming, then the position of "_". Example: before the
                 ' name "ABC_" passes and "_ABC" fails; after the name "_ABC" passes and "ABC_"
-                ' fails.
+                ' fails. The offered "@" needs no "_".
                 If intLen = 0 Then
                     strMsg = "追加文字が未設定です."
-                ElseIf strAdd.IndexOf("_") = -1 Then
+                ElseIf strAdd.IndexOf("_") = -1 And strAdd <> mMSG_AT Then
                     strMsg = "「" & Me.cmbAddPos.Text.Trim & "」の文字には、_ が必要です."
                 ElseIf strAdd.Length > 10 Then
                     strMsg = "追加文字は、10文字以内で."

@@ -362,7 +362,7 @@ Partial Public Class frmDBtoTb
                                     strSQL = strSQL & " ,'Oracle'"
                                     strSQL = strSQL & " , " & strNOW
                                     strSQL = strSQL & " , " & strNOW
-                                    strSQL = strSQL & " ,'" & Replace(mUserName, "'", "''") & " '"
+                                    strSQL = strSQL & " ,'" & Replace(mUserName, "'", "''") & "'"
                                     strSQL = strSQL & " ,0"
                                     strSQL = strSQL & " ,0"
                                     ' -1 is the Access value for True and marks the row as created
@@ -573,11 +573,14 @@ Partial Public Class frmDBtoTb
                                 Next
                             End If
                         Next
+                        rRetCode = eRetCode.ok
                     End If
                 End If
             End If
 
         Catch ex As Exception
+            ' A reader left open here would block the next command on mOraConn.
+            If objDR IsNot Nothing Then objDR.Close()
             strMessage = "ORADBtoMDBReverse.でエラーがありました."
             strMessage = strMessage & vbCrLf & " " & ex.Message
             MessageBox.Show(Me, strMessage, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -600,8 +603,11 @@ Partial Public Class frmDBtoTb
             AddLog(strLog, True, True, "")
 
         Finally
-            objConnMDB.Close()
-            objConnMDB.Dispose()
+            ' objConnMDB is Nothing when MDBConnect found no file.
+            If objConnMDB IsNot Nothing Then
+                objConnMDB.Close()
+                objConnMDB.Dispose()
+            End If
         End Try
 
         lblMessageStatus.Visible = False
@@ -739,11 +745,12 @@ Partial Public Class frmDBtoTb
         ' 20文字
         strDispDBName = pAddRightSpace(HostName, 20)
         ' Tabs separate host, database, user, password and port in one list entry. Each of the
-        ' last three follows the mSPACE100 run.
+        ' last three follows the mSPACE100 run. The password field stays empty: the list is saved
+        ' as plain text.
         strDispDBName = strDispDBName & vbTab & Database
         ' 右に100文字スペース
         strDispDBName = strDispDBName & vbTab & mSPACE100 & UserNm
-        strDispDBName = strDispDBName & vbTab & mSPACE100 & Passwd
+        strDispDBName = strDispDBName & vbTab & mSPACE100
         ' 右に100文字スペース
         strDispDBName = strDispDBName & vbTab & mSPACE100 & Port.ToString
 

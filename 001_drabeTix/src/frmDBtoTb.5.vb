@@ -326,7 +326,7 @@ Partial Public Class frmDBtoTb
                     strSQL_Select &= " , " & pDBDateSQL(Now(), "yyyy/MM/dd HH:mm:ss")
                     strSQL_Select &= " , " & pDBDateSQL(Now(), "yyyy/MM/dd HH:mm:ss")
                     strSQL_Select &= " ,?"
-                    mdbCommand.Parameters.AddWithValue("@作成者", mUserName & " ")
+                    mdbCommand.Parameters.AddWithValue("@作成者", mUserName)
                     strSQL_Select &= " ,0"
                     strSQL_Select &= " ,0"
                     ' REVERSE_DB is stored as -1, so later runs treat this table as a reverse
@@ -405,15 +405,17 @@ Partial Public Class frmDBtoTb
                             intLEN2 = 0
                             ' COLUMN_TYPE gives precision and scale. For example, decimal(10,2)
                             ' minus "decimal" and the brackets leaves "10,2", giving intLEN1 10
-                            ' and intLEN2 2, while varchar(50) gives 50. With no bracket,
-                            ' CHARACTER_MAXIMUM_LENGTH is kept.
+                            ' and intLEN2 2, while varchar(50) gives 50. With no bracket, or
+                            ' with the quoted values of an enum or set, CHARACTER_MAXIMUM_LENGTH is
+                            ' kept. Words after the bracket, such as unsigned, are dropped.
                             strDATA_LEN = pIn2String(readerM("COLUMN_TYPE"), False, "", False)
-                            If strDATA_LEN.IndexOf("(") = -1 Then
+                            If strDATA_LEN.IndexOf("(") = -1 OrElse strDATA_LEN.IndexOf("'") > -1 Then
                             Else
                                 ' () があれば、取り除く.
                                 strDATA_LEN = strDATA_LEN.Replace(strDATA_TYPE, "")
                                 strDATA_LEN = strDATA_LEN.Replace("(", "")
                                 strDATA_LEN = strDATA_LEN.Replace(")", "")
+                                strDATA_LEN = strDATA_LEN.Split(" "c)(0)
                                 If strDATA_LEN.IndexOf(",") = -1 Then
                                     intLEN1 = pIn2Number(strDATA_LEN)
                                 Else
@@ -513,8 +515,11 @@ Partial Public Class frmDBtoTb
 NEXT_TABLE_READ:
                 readerM.Close()
             Next
+            MySQLDBtoMDBReverse = eRetCode.ok
 
         Catch ex As Exception
+            ' A reader left open here would block the next command on mMySQLConn.
+            If readerM IsNot Nothing Then readerM.Close()
             strMsg = "MySQLDBtoMDBReverse.でエラーがありました."
             strMsg &= vbNewLine & " " & ex.Message
             MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -530,8 +535,11 @@ NEXT_TABLE_READ:
             End If
             AddLog(strMsg, True, True, "")
         Finally
-            mdbConnection.Close()
-            mdbConnection.Dispose()
+            ' mdbConnection is Nothing when MDBConnect found no file.
+            If mdbConnection IsNot Nothing Then
+                mdbConnection.Close()
+                mdbConnection.Dispose()
+            End If
         End Try
 EXIT_PROC:
         lblMessageStatus.Visible = False
@@ -562,7 +570,8 @@ EXIT_PROC:
         ' The list row is built up front but added only after Open succeeds.
         strMSG_List = pAddRightSpace(strHOSTNAME, 20)
         strMSG_List &= vbTab & strDBUSERID
-        strMSG_List &= vbTab & Me.mSPACE100 & strDBPASSWORD
+        ' The password field stays empty: the list is saved as plain text.
+        strMSG_List &= vbTab & Me.mSPACE100
         strMSG_List &= vbTab & Me.mSPACE100 & strDBNAME
         strMSG_List &= vbTab & Me.mSPACE100 & strDBPORT.ToString
 

@@ -122,8 +122,9 @@ Partial Public Class frmDBtoTb
             strSQL &= "			ON t.object_id = ep.major_id AND ep.minor_id = 0"
             strSQL &= "		 LEFT OUTER JOIN sysobjects as o"
             strSQL &= "			ON t.object_id = o.id"
-            strSQL &= "		 LEFT OUTER JOIN sys.sysusers as u"
-            strSQL &= "			ON o.uid = u.uid"
+            ' sysobjects.uid is the schema's ID, so TABLE_OWNER is the schema name.
+            strSQL &= "		 LEFT OUTER JOIN sys.schemas as u"
+            strSQL &= "			ON o.uid = u.schema_id"
             strSQL &= " Order By 2,1"
             cmd.CommandText = strSQL
 
@@ -215,9 +216,9 @@ Partial Public Class frmDBtoTb
                     strSQL = "SELECT "
                     strSQL &= " COUNT(*) CNT"
                     ' Each "]" is doubled so that a name containing "]" stays one bracketed
-                    ' identifier. The name carries no owner, so SQL Server resolves it through the
-                    ' login's default schema.
-                    strSQL &= " FROM [" & strTableNm.Replace("]", "]]") & "]"
+                    ' identifier. The schema goes in front, so a table outside the login's default
+                    ' schema is found too.
+                    strSQL &= " FROM [" & oTables(lngRecCount).strTableOWNER.Replace("]", "]]") & "].[" & strTableNm.Replace("]", "]]") & "]"
                     cmd.CommandText = strSQL
                     ' cmd is reused for every query, so old parameters are cleared before each new
                     ' command text.
@@ -417,7 +418,7 @@ Partial Public Class frmDBtoTb
                         strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
                         strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
                         strSQL &= " ,?"
-                        cmdOle.Parameters.AddWithValue("?", mUserName & " ")
+                        cmdOle.Parameters.AddWithValue("?", mUserName)
                         ' 修正許可 and 削除フラグ get 0, and REVERSE_DB gets -1 (True). That REVERSE_DB
                         ' value makes later runs treat this row as a reverse row and rebuild its
                         ' details.
@@ -498,6 +499,7 @@ Partial Public Class frmDBtoTb
                             strT = pIn2String(reader("DATA_TYPE"), False, "", False)
                             intD = pIn2Number(reader("DATA_PRECISION"))
                             intS = pIn2Number(reader("DATA_SCALE"))
+                            lngL = pIn2Number(reader("DATA_LENGTH"))
                             strDT = ""
                             strDT = pIn2String(reader("DATA_DEFAULT"), False, "", False)
                             strN = pIn2String(reader("NULLABLE"), False, "", False)
@@ -551,14 +553,15 @@ Partial Public Class frmDBtoTb
                                 strSQL &= " ,?"                                             ' 型,
                                 cmdOle.Parameters.AddWithValue("?", strT.Trim.ToUpper())
                             End If
-                            ' DATA_PRECISION is the literal 0 in the column query, so 整数桁数 and 長さ
-                            ' receive 0. 少数桁数 receives c.scale.
+                            ' DATA_PRECISION is the literal 0 in the column query, so 整数桁数 receives
+                            ' 0. 少数桁数 receives c.scale and 長さ c.max_length.
                             strSQL &= " ,  " & intD.ToString                                ' 整数桁数,
                             strSQL &= " ,  " & intS.ToString                                ' 少数桁数,
-                            strSQL &= " ,  " & intD.ToString                                ' 長さ,
+                            strSQL &= " ,  " & lngL.ToString                                ' 長さ,
                             strSQL &= " ,?"                                                 ' 備考,
                             cmdOle.Parameters.AddWithValue("?", strKR)
-                            If strN.ToUpper = "Y" Then
+                            ' is_nullable is a bit, which reads as True or False.
+                            If strN.ToUpper = "TRUE" Then
                                 strSQL &= " ,'NULL'"                                        ' [Null値] 
                             Else
                                 strSQL &= " ,'NOT NULL'"
@@ -589,9 +592,12 @@ Partial Public Class frmDBtoTb
                 reader.Close()
 
             Next lngRecCount
+            SQLServerDBtoMDBReverse = eRetCode.ok
 
 
         Catch ex As Exception
+            ' A reader left open here would block the next command on mSQLServerConn.
+            If reader IsNot Nothing Then reader.Close()
             strMsg = "SQLServerDBtoMDBReverse.でエラーがありました."
             strMsg = strMsg & vbCrLf & " " & ex.Message
             MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -71,6 +71,10 @@ Partial Public Class frmDBtoTb
         Call GetSaveFormDBListSQLServer(basComm.eGetSave.eSave)          ''SQLServerのデータベースをiniファイルへSAVE
         Call GetSaveFormMDBList(basComm.eGetSave.eSave)                  ''mdbファイル名をiniファイルへSAVE
         Call GetSaveFormSetting(basComm.eGetSave.eSave)
+        ' Closes whichever connection is still open.
+        mOraConn.Dispose()
+        If mMySQLConn IsNot Nothing Then mMySQLConn.Dispose()
+        If mSQLServerConn IsNot Nothing Then mSQLServerConn.Dispose()
     End Sub
 
     '**************************************************************************************
