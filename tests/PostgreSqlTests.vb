@@ -25,7 +25,7 @@ Public Class PostgreSqlTests
             Assert.False(d.Ctl(Of Panel)("panPostgreSQL").Enabled)
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
             Dim strEntry As String = Assert.Single(d.Items("lstPostgreSQLList"))
-            Assert.Equal({"127.0.0.1", "tester", Password, "sales", PgPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
+            Assert.Equal({"127.0.0.1", "tester", "", "sales", PgPort}, strEntry.Split(CChar(vbTab)).Select(Function(s) s.Trim()))
         End Using
     End Sub
 
@@ -44,7 +44,8 @@ Public Class PostgreSqlTests
     Public Sub InputChecksNameTheMissingOrWrongField()
         Dim cases()() As String = {
             New String() {"Host Name.が未設定です.", "", "5432", "u", "p", "d"},
-            New String() {"Port.が正しくありません.", "127.0.0.1", "100000", "u", "p", "d"},
+            New String() {"Port.が正しくありません.", "127.0.0.1", "70000", "u", "p", "d"},
+            New String() {"Port.が正しくありません.", "127.0.0.1", "", "u", "p", "d"},
             New String() {"DB Name.が未設定です.", "127.0.0.1", "5432", "u", "p", ""},
             New String() {"User Name.が未設定です.", "127.0.0.1", "5432", "", "p", "d"},
             New String() {"Password.が未設定です.", "127.0.0.1", "5432", "u", "", "d"},
@@ -62,15 +63,18 @@ Public Class PostgreSqlTests
     End Sub
 
     <Fact>
-    Public Sub DoubleClickingASavedConnectionFillsTheFieldsAndConnects()
+    Public Sub DoubleClickingASavedConnectionFillsTheFieldsAndAsksForThePassword()
         EnsureSales()
         Using d As FormDriver = EvbeTecOnPg("sales")
             d.Click("cmdDisConnect")
             d.Click("cmdPostgreSQLClear")
             d.Click("cmdPostgreSQLOpenDBlist")
             d.DoubleClickItem("lstPostgreSQLList", "sales")
-            Assert.Equal({"127.0.0.1", PgPort, "tester", Password, "sales"},
+            Assert.Equal("Password.が未設定です.", Assert.Single(d.Messages))
+            Assert.Equal({"127.0.0.1", PgPort, "tester", "", "sales"},
                          {d.Text("txtNpgSQLHostName"), d.Text("txtNpgSQLPort"), d.Text("txtNpgSQLUserName"), d.Text("txtNpgSQLPassword"), d.Text("txtNpgSQLDbName")})
+            d.Type("txtNpgSQLPassword", Password)
+            d.Click("cmdPostgreSQLConnect")
             Assert.True(d.Ctl(Of Panel)("panRevMDB").Enabled)
         End Using
     End Sub
@@ -97,6 +101,7 @@ Public Class PostgreSqlTests
             d.Click("cmdReverse")
             d.Click("cmdReverse")
             Assert.Equal({"リバースを開始します.", "リバースを開始します."}, d.Messages)
+            Assert.Equal("ok", d.ReturnCode())
         End Using
         Dim tables = CatalogRows(strMdb, "SELECT * FROM MAS_TABLEINFO ORDER BY 画面名等")
         Assert.Equal({"m_customer", "t_sale"}, tables.Select(Function(r) CStr(r("テーブル名"))))
@@ -162,7 +167,7 @@ Public Class PostgreSqlTests
             d.Ctl(Of ListBox)("lstSystem").SelectedIndex = -1
             d.Click("cmdReverse")
             d.Ctl(Of ListBox)("lstSystem").SelectedIndex = 0
-            d.Ctl(Of ComboBox)("cmbAddString").Text = "@"
+            d.Ctl(Of ComboBox)("cmbAddString").Text = "rv"
             d.Click("cmdReverse")
             d.Ctl(Of ComboBox)("cmbAddString").Text = "_rv"
             d.Ctl(Of ComboBox)("cmbAddPos").Text = "前に"

@@ -81,6 +81,8 @@ Public Class frmPostgreSQLtoTB
     Call GetSaveFormMDBList(basComm.eGetSave.eSave)
 
     Call GetSaveFormSetting(basComm.eGetSave.eSave)
+    ' Closes the connection if one is still open.
+    mNpgSQLConn.Dispose()
   End Sub
 
   Private Sub frmOraToTb_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -414,7 +416,8 @@ Public Class frmPostgreSQLtoTB
 
     Try
       Dim strMsg As String
-      Dim objBrush As Brush = New SolidBrush(lstLog.ForeColor)
+      Dim objForeBrush As New SolidBrush(lstLog.ForeColor)
+      Dim objBrush As Brush = objForeBrush
       strMsg = CType(lstLog.Items(e.Index), String)
 
       e.DrawBackground()                              '背景色描画
@@ -435,6 +438,7 @@ Public Class frmPostgreSQLtoTB
                                                 New RectangleF(e.Bounds.X, e.Bounds.Y,
                                                                  e.Bounds.Width, e.Bounds.Height))
       e.DrawFocusRectangle()
+      objForeBrush.Dispose()
     Catch ex As Exception
     End Try
   End Sub
@@ -539,7 +543,7 @@ Public Class frmPostgreSQLtoTB
   Private Function ChkForm() As basComm.eRetCode
     ' Anything except <なし> must contain "_" and be at most 10 characters after trimming. With 前に
     ' it may not start with "_", and with 後に it may not end with "_". For example, "_rv" passes
-    ' with 後に but fails with 前に. "@" always fails because it has no underscore.
+    ' with 後に but fails with 前に. The offered "@" needs no underscore.
     ChkForm = basComm.eRetCode.ok
 
     Dim msg As String = ""
@@ -555,7 +559,7 @@ Public Class frmPostgreSQLtoTB
       If cmbAddString.Text = mMSG_NON Then
       ElseIf intLen = 0 Then
         msg = "追加文字が未設定です."
-      ElseIf strAddString.IndexOf("_") = -1 Then
+      ElseIf strAddString.IndexOf("_") = -1 And strAddString <> mMSG_AT Then
         msg = "「" & cmbAddPos.Text.Trim & "」の文字には、_ が必要です."
       ElseIf strAddString.Length > 10 Then
         msg = "追加文字は、10文字以内で."
@@ -984,35 +988,34 @@ Public Class frmPostgreSQLtoTB
 
   'テーブル名から、分類を推測します
   Private Function GetTableNameTo分類(ByVal strTableNm As String) As String
-    ' The upper-cased name is searched anywhere, not only at the start, and the first match in
-    ' this order wins. For example, "T_ORDER" gives トランザクション, but "SALES_HIS" matches "S_" before
-    ' "HIS_" and gives 集計データ.
+    ' Only the start of the upper-cased name is compared, and the first match in this order wins.
+    ' For example, "T_ORDER" gives トランザクション and "SUM_SALES" gives 集計データ.
     Dim strRtn As String = "その他"
 
     strTableNm = strTableNm.ToUpper
-    If strTableNm.IndexOf("M_") > -1 Then
+    If strTableNm.IndexOf("M_") = 0 Then
       strRtn = "マスタ"
-    ElseIf strTableNm.IndexOf("MAS_") > -1 Then
+    ElseIf strTableNm.IndexOf("MAS_") = 0 Then
       strRtn = "マスタ"
-    ElseIf strTableNm.IndexOf("KBN_") > -1 Then
+    ElseIf strTableNm.IndexOf("KBN_") = 0 Then
       strRtn = "区分"
-    ElseIf strTableNm.IndexOf("K_") > -1 Then
+    ElseIf strTableNm.IndexOf("K_") = 0 Then
       strRtn = "区分"
-    ElseIf strTableNm.IndexOf("INI_") > -1 Then
+    ElseIf strTableNm.IndexOf("INI_") = 0 Then
       strRtn = "管理データ"
-    ElseIf strTableNm.IndexOf("PARA_") > -1 Then
+    ElseIf strTableNm.IndexOf("PARA_") = 0 Then
       strRtn = "管理データ"
-    ElseIf strTableNm.IndexOf("S_") > -1 Then
+    ElseIf strTableNm.IndexOf("S_") = 0 Then
       strRtn = "集計データ"
-    ElseIf strTableNm.IndexOf("SUM_") > -1 Then
+    ElseIf strTableNm.IndexOf("SUM_") = 0 Then
       strRtn = "集計データ"
-    ElseIf strTableNm.IndexOf("T_") > -1 Then
+    ElseIf strTableNm.IndexOf("T_") = 0 Then
       strRtn = "トランザクション"
-    ElseIf strTableNm.IndexOf("TRN") > -1 Then
+    ElseIf strTableNm.IndexOf("TRN") = 0 Then
       strRtn = "トランザクション"
-    ElseIf strTableNm.IndexOf("R_") > -1 Then
+    ElseIf strTableNm.IndexOf("R_") = 0 Then
       strRtn = "履歴"
-    ElseIf strTableNm.IndexOf("HIS_") > -1 Then
+    ElseIf strTableNm.IndexOf("HIS_") = 0 Then
       strRtn = "履歴"
     Else
       strRtn = "その他"
@@ -1065,7 +1068,8 @@ Public Class frmPostgreSQLtoTB
   '**********************************************************************
   Private Function PostgreSQLChkInput() As basComm.eRetCode
     ' The checks run in this order, and the first failure decides the message and focus. An empty
-    ' port skips the range checks. The host must pass pIsIpAddress, so host names are rejected.
+    ' or non-numeric port reads as 0 and is refused. The host must pass pIsIpAddress, so host names
+    ' are rejected.
     PostgreSQLChkInput = basComm.eRetCode.ok
 
     Dim msg As String = ""
@@ -1079,10 +1083,10 @@ Public Class frmPostgreSQLtoTB
       If strHostName.Length = 0 Then
         msg = "Host Name.が未設定です."
         txtNpgSQLHostName.Focus()
-      ElseIf dblPort > 99999 And txtNpgSQLPort.Text.Trim.Length > 0 Then
+      ElseIf dblPort > 65535 And txtNpgSQLPort.Text.Trim.Length > 0 Then
         msg = "Port.が正しくありません."
         txtNpgSQLPort.Focus()
-      ElseIf dblPort < 0 And txtNpgSQLPort.Text.Trim.Length > 0 Then
+      ElseIf dblPort <= 0 Then
         msg = "Port.が正しくありません."
         txtNpgSQLPort.Focus()
       ElseIf strDbName.Length = 0 Then
@@ -1146,12 +1150,13 @@ Public Class frmPostgreSQLtoTB
     lstPostgreSQLList.Visible = False
     mbolConnectDB = False
 
-    ' The entry layout is host, user, password, DB name, port, separated by tabs.
+    ' The entry layout is host, user, password, DB name, port, separated by tabs. The password
+    ' field stays empty: the list is saved as plain text.
     ' lstPostgreSQLList_DoubleClick relies on exactly five fields in this order. The host is
     ' padded to 20 characters. The entry is added only after Open succeeds.
     strAdd = basComm.pAddRightSpace(strHostName, 20)
     strAdd += vbTab & strUserName
-    strAdd += vbTab & mSPACE100 & strPassword
+    strAdd += vbTab & mSPACE100
     strAdd += vbTab & mSPACE100 & strDbName
     strAdd += vbTab & mSPACE100 & intPort.ToString
 
@@ -1585,7 +1590,7 @@ Public Class frmPostgreSQLtoTB
                   strSQL &= " ,'PostgreSQL'"                                    'ファイル種別
                   strSQL &= " , " & pDBDateSQL(Now)                           '作成年月日
                   strSQL &= " , " & pDBDateSQL(Now)                           '更新年月日
-                  strSQL &= " ,'" & SqlText(mUserName) & " '"                                '作成者
+                  strSQL &= " ,'" & SqlText(mUserName) & "'"                                '作成者
                   strSQL &= " ,0"                                '修正許可.0
                   strSQL &= " ,0"                                '削除フラグ=0
                   ' -1 is Access True for REVERSE_DB. It is what lets the next run delete and
@@ -1764,11 +1769,14 @@ Public Class frmPostgreSQLtoTB
               End If
               pDR.Close()
             Next I
+            PostgreSQLDBtoMDBReverse = basComm.eRetCode.ok
           End If
         End If
       End If
 
     Catch ex As Exception
+      ' A reader left open here would block the next command on mNpgSQLConn.
+      If pDR IsNot Nothing Then pDR.Close()
       msg = "PostgreSQLDBtoMDBReverse.でエラーがありました."
       msg &= Chr(13) & Chr(10) & " " & ex.Message
 
