@@ -47,6 +47,22 @@ Partial Public Class frmDBtoTb
     Private pDATE As String = "'"
     Private mSPACE100 As String = Space(100)
 
+    Private Structure minfTable
+        Public strTableOWNER As String
+        Public strTableName As String
+        Public strComment As String
+        Public lngObjectID As Long
+    End Structure
+    Private Structure minfIndex
+        Public strTableName As String
+        Public strIndexName As String
+        Public intIndexRowNo As Integer
+        Public strColumnName As String
+        Public strUNIQUENESS As String
+        Public intOrderNum As Integer
+    End Structure
+
+    'Windows フォーム デザイナで必要です。
     Private components As System.ComponentModel.IContainer
 
     Public Sub New()

@@ -1,7 +1,64 @@
+Imports System.Data.SqlClient
+
 Partial Public Class frmDBtoTb
     Inherits System.Windows.Forms.Form
 
-    'Windows フォーム デザイナで必要です。
+    ''' <summary>
+    ''' Opens mSQLServerConn from the form fields and, only on success, lists the connection in
+    ''' lstSQLServerList.
+    ''' </summary>
+    Private Function SQLServerDbConnection() As eRetCode
+        SQLServerDbConnection = eRetCode.failed
+        Dim strMsg As String = ""
+        Dim strHOSTNAME As String = pIn2String(txtSQLServerHostName.Text.Trim, False, "", False)
+        Dim strDBPORT As String = pIn2Number(txtSQLServerPort.Text.Trim)
+        Dim strDBUSERID As String = pIn2String(txtSQLServerUserName.Text.Trim, False, "", False)
+        Dim strDBPASSWORD As String = pIn2String(txtSQLServerPassword.Text.Trim, False, "", False)
+        Dim strDBNAME As String = pIn2String(txtSQLServerDBname.Text.Trim, False, "", False)
+
+        Dim strConectionString As String = ""
+        Dim strMSG_List As String = ""
+        lstSQLServerList.Visible = False
+        ' Cleared before the attempt, so a failed open leaves mbolConnectDB False.
+        mbolConnectDB = False
+
+        ' The list row is built up front but added only after Open succeeds.
+        strMSG_List = pAddRightSpace(strHOSTNAME, 20)
+        strMSG_List &= vbTab & strDBUSERID
+        ' The password field stays empty: the list is saved as plain text.
+        strMSG_List &= vbTab & Me.mSPACE100
+        strMSG_List &= vbTab & Me.mSPACE100 & strDBNAME
+        strMSG_List &= vbTab & Me.mSPACE100 & strDBPORT.ToString
+
+        ' Port 0 or the default 1433 leaves the port out. Any other port is added after the host
+        ' name with a comma.
+        If CDbl(strDBPORT) = 0 Or
+           CDbl(strDBPORT) = 1433 Then
+            strConectionString = " Data Source      = " & strHOSTNAME
+        Else
+            strConectionString = " Data Source      = " & strHOSTNAME & "," & strDBPORT
+        End If
+        strConectionString &= ";User ID         = " & strDBUSERID
+        strConectionString &= ";Password        = " & strDBPASSWORD
+        strConectionString &= ";Initial Catalog = " & strDBNAME
+        Try
+            mSQLServerConn = New SqlConnection()
+            mSQLServerConn.ConnectionString = strConectionString
+            mSQLServerConn.Open()
+            mbolConnectDB = True
+
+            SQLServerDbConnection = eRetCode.OK
+            pAddListBoxItem(strMSG_List, lstSQLServerList, True, False, True, False, False, False, True)
+            AddLog("SQLServer.に接続しました.", True, False, "")
+            AddLog(strHOSTNAME & " : " & strDBNAME, False, False, "")
+        Catch ex As Exception
+            strMsg = "SQLServerDbConnection.でエラーがありました."
+            strMsg &= vbNewLine & " " & ex.Message
+            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            AddLog(strMsg.Replace(vbNewLine, ""), True, True, "")
+            AddLog(strHOSTNAME & " : " & strDBUSERID, False, False, "")
+        End Try
+    End Function
 
     ''' <summary>
     ''' SQLServerDBをMDBにリバースする.
@@ -630,163 +687,5 @@ Partial Public Class frmDBtoTb
         Application.DoEvents()
 
     End Function
-
-    ''' <summary>
-    ''' MDBに接続する.
-    ''' </summary>
-    Private Function MDBConnect(ByVal strFileFull As String, _
-                                ByRef rMDBConn As System.Data.OleDb.OleDbConnection) _
-                                As eRetCode
-        ' The file's existence is checked before the connection is opened. Each failure shows its
-        ' own message box and returns failed, so callers only need to log.
-        MDBConnect = eRetCode.failed
-
-        Dim strMsg As String = ""
-
-        lstMDBFile.Visible = False
-
-        'MDBファイルの存在確認
-        pRetVal = pChk_File(strFileFull)
-        If pRetVal = eRetCode.failed Then
-            strMsg = "指定のファイルが存在していません."
-            strMsg &= vbCrLf & "管理者に連絡してください."
-        Else
-            pRetVal = pOLEDBConnectDB(strFileFull, rMDBConn, "", "", False, "")
-            If pRetVal = eRetCode.failed Then
-                strMsg = "データベースに接続できませんでした."
-                strMsg &= vbCrLf & "管理者に連絡してください."
-            Else
-                MDBConnect = eRetCode.ok
-            End If
-        End If
-
-        If strMsg.Length = 0 Then
-            MDBConnect = eRetCode.ok
-        Else
-            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Return eRetCode.failed
-        End If
-
-    End Function
-
-    ''' <summary>
-    ''' システムを取得する
-    ''' </summary>
-    Private Function MDBGetSysemList(ByVal strFileFull As String) _
-                                               As eRetCode
-        MDBGetSysemList = eRetCode.failed
-
-        Dim strMsg As String = ""
-
-        Dim cn As System.Data.OleDb.OleDbConnection = Nothing
-        Dim cmd As New System.Data.OleDb.OleDbCommand()
-        Dim reader As System.Data.OleDb.OleDbDataReader = Nothing
-
-        Dim strSQL As String = ""
-
-        Dim strFileWork As String = ""
-        Dim strWork As String = ""
-
-        lstSystem.Items.Clear()
-
-        pRetVal = MDBConnect(strFileFull, cn)
-        If pRetVal = eRetCode.failed Then
-        Else
-
-            Try
-                cmd.Connection = cn
-                strSQL = "SELECT "
-                strSQL &= " * "
-                strSQL &= " FROM MAS_SYSTEM"
-                ' Systems flagged 出力しない are left out of the list.
-                strSQL &= " WHERE 出力しない = false"
-                strSQL &= " ORDER BY システム名"
-
-                cmd.CommandText = strSQL
-
-                reader = cmd.ExecuteReader()
-                If reader.HasRows = False Then
-                Else
-                    Do While (reader.Read())
-                        lstSystem.Items.Add(pIn2String(reader("システム名"), False, "", False))
-                    Loop
-
-                    MDBGetSysemList = eRetCode.ok
-
-                    'ListBox へ
-                    strFileWork = txtMDBFile.Text.Trim
-                    ' The list entry is the file name, a tab, mSPACE100 and then the full path.
-                    strWork = strFileWork & vbTab & mSPACE100 & txtMDBFull.Text
-                    pAddListBoxItem(strWork, lstMDBFile, True, False, True, False, False, False, True)
-
-                End If
-                reader.Close()
-
-                ' An empty system list sets strMsg, so the function ends failed and shows a
-                ' message box even though the query itself worked.
-                If lstSystem.Items.Count = 0 Then
-                    strMsg = "リバース先のシステムがありませんでした."
-                    AddLog(strMsg, True, True, "")
-
-                    AddLog(txtMDBFile.Text.Trim, False, True, "")
-
-                Else
-                    AddLog(txtMDBFile.Text.Trim & "に接続しました.", True, False, "")
-
-                    MDBGetSysemList = eRetCode.ok
-                End If
-
-            Catch ex As Exception
-                ' The message is upper-cased before the search for MAS_SYSTEM. When it also
-                ' contains "見つかり", the table is missing and the file is reported as not being a
-                ' catalog file.
-                strMsg = ex.Message.ToUpper()
-                Dim strWk As String = ""
-                If strMsg.IndexOf("MAS_SYSTEM") > -1 Then
-                    If strMsg.IndexOf("見つかり") > -1 Then
-                        strWk = "TableEditorのファイルではないようです."
-                    End If
-                End If
-
-                If strWk.Length = 0 Then
-                    strMsg = "MDBGetSysemList.でエラーがありました."
-                    strMsg = strMsg & vbCrLf & " " & ex.Message
-                Else
-                    strMsg = strWk
-                End If
-
-                AddLog(strMsg.Replace(vbCrLf, "."), True, True, "")
-                AddLog(txtMDBFile.Text.Trim, False, True, "")
-
-            Finally
-                ' This is reached only after MDBConnect succeeded, so cn is set here.
-                cn.Close()
-                cn.Dispose()
-            End Try
-
-        End If
-
-        ' The result is ok only when no message was set. An exception or an empty list both end up
-        ' in a message box as well as in the log.
-        If strMsg.Length = 0 Then
-            MDBGetSysemList = eRetCode.ok
-        Else
-            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Return eRetCode.failed
-        End If
-
-    End Function
-
-    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
 
 End Class

@@ -1,6 +1,18 @@
 Partial Class frmDBtoTb
     Inherits System.Windows.Forms.Form
 
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  
     'コード エディタを使って変更しないでください。
@@ -967,5 +979,85 @@ Partial Class frmDBtoTb
         Me.PerformLayout()
 
     End Sub
+
+    Friend WithEvents objStatus As System.Windows.Forms.StatusStrip
+    Friend WithEvents objProgressBar As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents lblMessageStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents objToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents cmdOpenTb As System.Windows.Forms.Button
+    Friend WithEvents lblMessage As System.Windows.Forms.Label
+    Friend WithEvents panRevMDB As System.Windows.Forms.Panel
+    Friend WithEvents cmdGetMDBSystemList As System.Windows.Forms.Button
+    Friend WithEvents cmdOpenMDBList As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lstSystem As System.Windows.Forms.ListBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtMDBFull As System.Windows.Forms.TextBox
+    Friend WithEvents txtMDBFile As System.Windows.Forms.TextBox
+    Friend WithEvents cmdReverse As System.Windows.Forms.Button
+    Friend WithEvents cmdDisConnect As System.Windows.Forms.Button
+    Friend WithEvents panOracle As System.Windows.Forms.Panel
+    Friend WithEvents cmdOraClear As System.Windows.Forms.Button
+    Friend WithEvents txtOraPort As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cmdOraOpenDBlist As System.Windows.Forms.Button
+    Friend WithEvents txtOraPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtOraUserName As System.Windows.Forms.TextBox
+    Friend WithEvents txtOraHostName As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmdOraConnect As System.Windows.Forms.Button
+    Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Friend WithEvents lstMDBFile As System.Windows.Forms.ListBox
+    Friend WithEvents lstOraDbList As System.Windows.Forms.ListBox
+    Friend WithEvents lstLog As System.Windows.Forms.ListBox
+    Friend WithEvents txtOraInstance As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblOraTitle As System.Windows.Forms.Label
+    Friend WithEvents rdoOra As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoMySQL As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSQLServer As System.Windows.Forms.RadioButton
+    Friend WithEvents panMySQL As System.Windows.Forms.Panel
+    Friend WithEvents lblMySQLTitle As System.Windows.Forms.Label
+    Friend WithEvents cmdMySQLClear As System.Windows.Forms.Button
+    Friend WithEvents txtMySQLPort As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cmdMySQLOpenDBlist As System.Windows.Forms.Button
+    Friend WithEvents txtMySQLSchema As System.Windows.Forms.TextBox
+    Friend WithEvents txtMySQLPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtMySQLUserName As System.Windows.Forms.TextBox
+    Friend WithEvents txtMySQLHostName As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents cmdMySQLConnect As System.Windows.Forms.Button
+    Friend WithEvents lstMySQLDbList As System.Windows.Forms.ListBox
+    Friend WithEvents panSQLSerrver As System.Windows.Forms.Panel
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents cmdSQLServerClear As System.Windows.Forms.Button
+    Friend WithEvents cmdSQLServerOpenDBlist As System.Windows.Forms.Button
+    Friend WithEvents cmdSQLServerConnect As System.Windows.Forms.Button
+    Friend WithEvents panSelect As System.Windows.Forms.Panel
+    Friend WithEvents cmbAddString As System.Windows.Forms.ComboBox
+    Friend WithEvents lstSQLServerList As System.Windows.Forms.ListBox
+    Friend WithEvents txtSQLServerPort As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtSQLServerDBname As System.Windows.Forms.TextBox
+    Friend WithEvents txtSQLServerPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtSQLServerUserName As System.Windows.Forms.TextBox
+    Friend WithEvents txtSQLServerHostName As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents cmdAddStringDbName As System.Windows.Forms.Button
+    Friend WithEvents cmbAddPos As System.Windows.Forms.ComboBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents chkNameJPN As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGetCount As System.Windows.Forms.CheckBox
+    Friend WithEvents lblMessageCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents chkTypeUpper As System.Windows.Forms.CheckBox
 
 End Class

@@ -1,9 +1,48 @@
 Imports Oracle.ManagedDataAccess.Client
-Imports MySql.Data.MySqlClient
 Imports System.Data.OleDb
 
 Partial Public Class frmDBtoTb
     Inherits System.Windows.Forms.Form
+
+    Private Function ORADbConnection() As eRetCode
+        Dim iRc As eRetCode = eRetCode.failed
+        Dim msg As String = ""
+
+        Dim strHostName As String = pIn2String(txtOraHostName.Text.Trim, False, "", False)
+        Dim strPort As String = CStr(pIn2Number(txtOraPort.Text.Trim))
+        Dim strInstance As String = pIn2String(txtOraInstance.Text.Trim, False, "", False)
+        Dim strUserName As String = pIn2String(txtOraUserName.Text.Trim, False, "", False)
+        Dim strPassWord As String = pIn2String(txtOraPassword.Text.Trim, False, "", False)
+        '
+        Dim prm_ODP As String = ""
+        Dim strEntry As String = ""
+        lstOraDbList.Visible = False
+        mbolConnectDB = False
+
+        strEntry = pAddRightSpace(strHostName, 20)
+        strEntry = strEntry & vbTab & strUserName
+        ' The password field stays empty: the list is saved as plain text.
+        strEntry = strEntry & vbTab & mSPACE100
+        strEntry = strEntry & vbTab & mSPACE100 & strInstance
+        strEntry = strEntry & vbTab & mSPACE100 & strPort.ToString
+
+        strHostName = strHostName & ":" & strPort.ToString & "/" & strInstance
+
+        Dim ret As eRetCode
+        ret = pODPOraConnect(strUserName, strPassWord, strHostName _
+                                                    , False, mOraConn, msg)
+        If ret = eRetCode.failed Then
+            MessageBox.Show(Me, msg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            AddLog(msg.Replace(vbCrLf, ""), True, True, "")
+            AddLog(strHostName & " : " & strUserName, False, False, "")
+        Else
+            Call pAddListBoxItem(strEntry, lstOraDbList, True, False, True, False, False, False, True)
+            AddLog("Oracle.に接続しました.", True, False, "")
+            AddLog(strHostName & " : " & strUserName, False, False, "")
+            iRc = eRetCode.ok
+        End If
+        Return iRc
+    End Function
 
     ''' <summary>
     ''' Copies every table of the connected Oracle schema into the catalog under strSystemNm. It
@@ -703,77 +742,6 @@ Partial Public Class frmDBtoTb
             strMessage = strMessage & vbCrLf & " " & ex.Message
             AddLog(strMessage.Replace(vbCrLf, "."), True, True, "")
 
-        End Try
-
-        Return rRetCode
-
-    End Function
-
-    ''' <summary>
-    ''' Opens mMySQLConn from the form fields and adds one entry for it to lstMySQLDbList.
-    ''' mbolConnectDB is cleared first and set only after Open succeeds, so it stays False on any
-    ''' failure.
-    ''' </summary>
-    Private Function MySQLDbConnection() As eRetCode
-        Dim rRetCode As eRetCode
-        rRetCode = eRetCode.failed
-
-        Dim strMessage As String = ""
-
-        Dim HostName As String = pIn2String(txtMySQLHostName.Text.Trim, False, "", False)
-        ' The port goes through pIn2Number and is then held as text for the connection string.
-        Dim Port As String = pIn2Number(txtMySQLPort.Text.Trim)
-        Dim UserNm As String = pIn2String(txtMySQLUserName.Text.Trim, False, "", False)
-        Dim Passwd As String = pIn2String(txtMySQLPassword.Text.Trim, False, "", False)
-        Dim Database As String = pIn2String(txtMySQLSchema.Text.Trim, False, "", False)
-
-        Dim mysqlConn_str As String = ""
-
-        Dim strDispDBName As String = ""
-
-        lstMySQLDbList.Visible = False
-
-        mbolConnectDB = False
-
-        ' Field values are joined into the connection string as typed, after trimming.
-        mysqlConn_str = "Server=" & HostName & ";"
-        mysqlConn_str = mysqlConn_str & "Port=" & Port.ToString & ";"
-        mysqlConn_str = mysqlConn_str & "Database=" & Database & ";"
-        mysqlConn_str = mysqlConn_str & "User ID=" & UserNm & ";"
-        mysqlConn_str = mysqlConn_str & "Password=" & Passwd & ";"
-
-        ' 20文字
-        strDispDBName = pAddRightSpace(HostName, 20)
-        ' Tabs separate host, database, user, password and port in one list entry. Each of the
-        ' last three follows the mSPACE100 run. The password field stays empty: the list is saved
-        ' as plain text.
-        strDispDBName = strDispDBName & vbTab & Database
-        ' 右に100文字スペース
-        strDispDBName = strDispDBName & vbTab & mSPACE100 & UserNm
-        strDispDBName = strDispDBName & vbTab & mSPACE100
-        ' 右に100文字スペース
-        strDispDBName = strDispDBName & vbTab & mSPACE100 & Port.ToString
-
-        Try
-
-            mMySQLConn = New MySqlConnection(mysqlConn_str)
-            mMySQLConn.Open()
-
-            mbolConnectDB = True
-
-            rRetCode = eRetCode.ok
-            pAddListBoxItem(strDispDBName, lstMySQLDbList, True, False, True, False, False, False, True)
-            AddLog("MySQL.に接続しました.", True, False, "")
-            AddLog(HostName & " : " & Database, False, False, "")
-
-        Catch ex As Exception
-            strMessage = "MySQLDbConnection.でエラーがありました."
-            strMessage = strMessage & vbCrLf & " " & ex.Message
-            MessageBox.Show(Me, strMessage, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-
-            AddLog(strMessage.Replace(vbCrLf, ""), True, True, "")
-
-            AddLog(HostName & " : " & UserNm, False, False, "")
         End Try
 
         Return rRetCode

@@ -575,44 +575,4 @@ Partial Public Class frmDBtoTb
         Return strBunrui
     End Function
 
-    Private Function ORADbConnection() As eRetCode
-        Dim iRc As eRetCode = eRetCode.failed
-        Dim msg As String = ""
-
-        Dim strHostName As String = pIn2String(txtOraHostName.Text.Trim, False, "", False)
-        Dim strPort As String = CStr(pIn2Number(txtOraPort.Text.Trim))
-        Dim strInstance As String = pIn2String(txtOraInstance.Text.Trim, False, "", False)
-        Dim strUserName As String = pIn2String(txtOraUserName.Text.Trim, False, "", False)
-        Dim strPassWord As String = pIn2String(txtOraPassword.Text.Trim, False, "", False)
-        '
-        Dim prm_ODP As String = ""
-        Dim strEntry As String = ""
-        lstOraDbList.Visible = False
-        mbolConnectDB = False
-
-        strEntry = pAddRightSpace(strHostName, 20)
-        strEntry = strEntry & vbTab & strUserName
-        ' The password field stays empty: the list is saved as plain text.
-        strEntry = strEntry & vbTab & mSPACE100
-        strEntry = strEntry & vbTab & mSPACE100 & strInstance
-        strEntry = strEntry & vbTab & mSPACE100 & strPort.ToString
-
-        strHostName = strHostName & ":" & strPort.ToString & "/" & strInstance
-
-        Dim ret As eRetCode
-        ret = pODPOraConnect(strUserName, strPassWord, strHostName _
-                                                    , False, mOraConn, msg)
-        If ret = eRetCode.failed Then
-            MessageBox.Show(Me, msg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            AddLog(msg.Replace(vbCrLf, ""), True, True, "")
-            AddLog(strHostName & " : " & strUserName, False, False, "")
-        Else
-            Call pAddListBoxItem(strEntry, lstOraDbList, True, False, True, False, False, False, True)
-            AddLog("Oracle.に接続しました.", True, False, "")
-            AddLog(strHostName & " : " & strUserName, False, False, "")
-            iRc = eRetCode.ok
-        End If
-        Return iRc
-    End Function
-
 End Class

@@ -1,9 +1,79 @@
 Imports MySql.Data.MySqlClient
-Imports System.Data.SqlClient
 
 
 Partial Public Class frmDBtoTb
     Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Opens mMySQLConn from the form fields and adds one entry for it to lstMySQLDbList.
+    ''' mbolConnectDB is cleared first and set only after Open succeeds, so it stays False on any
+    ''' failure.
+    ''' </summary>
+    Private Function MySQLDbConnection() As eRetCode
+        Dim rRetCode As eRetCode
+        rRetCode = eRetCode.failed
+
+        Dim strMessage As String = ""
+
+        Dim HostName As String = pIn2String(txtMySQLHostName.Text.Trim, False, "", False)
+        ' The port goes through pIn2Number and is then held as text for the connection string.
+        Dim Port As String = pIn2Number(txtMySQLPort.Text.Trim)
+        Dim UserNm As String = pIn2String(txtMySQLUserName.Text.Trim, False, "", False)
+        Dim Passwd As String = pIn2String(txtMySQLPassword.Text.Trim, False, "", False)
+        Dim Database As String = pIn2String(txtMySQLSchema.Text.Trim, False, "", False)
+
+        Dim mysqlConn_str As String = ""
+
+        Dim strDispDBName As String = ""
+
+        lstMySQLDbList.Visible = False
+
+        mbolConnectDB = False
+
+        ' Field values are joined into the connection string as typed, after trimming.
+        mysqlConn_str = "Server=" & HostName & ";"
+        mysqlConn_str = mysqlConn_str & "Port=" & Port.ToString & ";"
+        mysqlConn_str = mysqlConn_str & "Database=" & Database & ";"
+        mysqlConn_str = mysqlConn_str & "User ID=" & UserNm & ";"
+        mysqlConn_str = mysqlConn_str & "Password=" & Passwd & ";"
+
+        ' 20文字
+        strDispDBName = pAddRightSpace(HostName, 20)
+        ' Tabs separate host, database, user, password and port in one list entry. Each of the
+        ' last three follows the mSPACE100 run. The password field stays empty: the list is saved
+        ' as plain text.
+        strDispDBName = strDispDBName & vbTab & Database
+        ' 右に100文字スペース
+        strDispDBName = strDispDBName & vbTab & mSPACE100 & UserNm
+        strDispDBName = strDispDBName & vbTab & mSPACE100
+        ' 右に100文字スペース
+        strDispDBName = strDispDBName & vbTab & mSPACE100 & Port.ToString
+
+        Try
+
+            mMySQLConn = New MySqlConnection(mysqlConn_str)
+            mMySQLConn.Open()
+
+            mbolConnectDB = True
+
+            rRetCode = eRetCode.ok
+            pAddListBoxItem(strDispDBName, lstMySQLDbList, True, False, True, False, False, False, True)
+            AddLog("MySQL.に接続しました.", True, False, "")
+            AddLog(HostName & " : " & Database, False, False, "")
+
+        Catch ex As Exception
+            strMessage = "MySQLDbConnection.でエラーがありました."
+            strMessage = strMessage & vbCrLf & " " & ex.Message
+            MessageBox.Show(Me, strMessage, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+
+            AddLog(strMessage.Replace(vbCrLf, ""), True, True, "")
+
+            AddLog(HostName & " : " & UserNm, False, False, "")
+        End Try
+
+        Return rRetCode
+
+    End Function
 
     ''' <summary>
     ''' Copies the tables and columns of the schema in txtMySQLSchema into MAS_TABLEINFO and
@@ -547,61 +617,5 @@ EXIT_PROC:
         objProgressBar.Visible = False
         Application.DoEvents()
 
-    End Function
-    ''' <summary>
-    ''' Opens mSQLServerConn from the form fields and, only on success, lists the connection in
-    ''' lstSQLServerList.
-    ''' </summary>
-    Private Function SQLServerDbConnection() As eRetCode
-        SQLServerDbConnection = eRetCode.failed
-        Dim strMsg As String = ""
-        Dim strHOSTNAME As String = pIn2String(txtSQLServerHostName.Text.Trim, False, "", False)
-        Dim strDBPORT As String = pIn2Number(txtSQLServerPort.Text.Trim)
-        Dim strDBUSERID As String = pIn2String(txtSQLServerUserName.Text.Trim, False, "", False)
-        Dim strDBPASSWORD As String = pIn2String(txtSQLServerPassword.Text.Trim, False, "", False)
-        Dim strDBNAME As String = pIn2String(txtSQLServerDBname.Text.Trim, False, "", False)
-
-        Dim strConectionString As String = ""
-        Dim strMSG_List As String = ""
-        lstSQLServerList.Visible = False
-        ' Cleared before the attempt, so a failed open leaves mbolConnectDB False.
-        mbolConnectDB = False
-
-        ' The list row is built up front but added only after Open succeeds.
-        strMSG_List = pAddRightSpace(strHOSTNAME, 20)
-        strMSG_List &= vbTab & strDBUSERID
-        ' The password field stays empty: the list is saved as plain text.
-        strMSG_List &= vbTab & Me.mSPACE100
-        strMSG_List &= vbTab & Me.mSPACE100 & strDBNAME
-        strMSG_List &= vbTab & Me.mSPACE100 & strDBPORT.ToString
-
-        ' Port 0 or the default 1433 leaves the port out. Any other port is added after the host
-        ' name with a comma.
-        If CDbl(strDBPORT) = 0 Or
-           CDbl(strDBPORT) = 1433 Then
-            strConectionString = " Data Source      = " & strHOSTNAME
-        Else
-            strConectionString = " Data Source      = " & strHOSTNAME & "," & strDBPORT
-        End If
-        strConectionString &= ";User ID         = " & strDBUSERID
-        strConectionString &= ";Password        = " & strDBPASSWORD
-        strConectionString &= ";Initial Catalog = " & strDBNAME
-        Try
-            mSQLServerConn = New SqlConnection()
-            mSQLServerConn.ConnectionString = strConectionString
-            mSQLServerConn.Open()
-            mbolConnectDB = True
-
-            SQLServerDbConnection = eRetCode.OK
-            pAddListBoxItem(strMSG_List, lstSQLServerList, True, False, True, False, False, False, True)
-            AddLog("SQLServer.に接続しました.", True, False, "")
-            AddLog(strHOSTNAME & " : " & strDBNAME, False, False, "")
-        Catch ex As Exception
-            strMsg = "SQLServerDbConnection.でエラーがありました."
-            strMsg &= vbNewLine & " " & ex.Message
-            MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            AddLog(strMsg.Replace(vbNewLine, ""), True, True, "")
-            AddLog(strHOSTNAME & " : " & strDBUSERID, False, False, "")
-        End Try
     End Function
 End Class
