@@ -35,7 +35,7 @@ Public Class SqlServerTests
         Using d As FormDriver = OnSqlServerPanel("127.0.0.1", "1", "db", "sa", "pw")
             Assert.StartsWith("SQLServerDbConnection.でエラーがありました.", Assert.Single(d.Messages))
             Assert.True(d.LogHas("[ERROR] : SQLServerDbConnection.でエラーがありました."))
-            Assert.True(d.Ctl(Of Panel)("panSQLSerrver").Enabled)
+            Assert.True(d.Ctl(Of Panel)("panSQLServer").Enabled)
             Assert.True(d.Ctl(Of Panel)("panSelect").Enabled)
             Assert.False(d.Ctl(Of Panel)("panRevMDB").Enabled)
             Assert.Empty(d.Items("lstSQLServerList"))

@@ -42,9 +42,9 @@ Partial Public Class frmDBtoTb
     ''' <summary>
     ''' システムを取得する
     ''' </summary>
-    Private Function MDBGetSysemList(ByVal strFileFull As String) _
+    Private Function MDBGetSystemList(ByVal strFileFull As String) _
                                                As eRetCode
-        MDBGetSysemList = eRetCode.failed
+        MDBGetSystemList = eRetCode.failed
 
         Dim strMsg As String = ""
 
@@ -81,7 +81,7 @@ Partial Public Class frmDBtoTb
                         lstSystem.Items.Add(pIn2String(reader("システム名"), False, "", False))
                     Loop
 
-                    MDBGetSysemList = eRetCode.ok
+                    MDBGetSystemList = eRetCode.ok
 
                     'ListBox へ
                     strFileWork = txtMDBFile.Text.Trim
@@ -103,7 +103,7 @@ Partial Public Class frmDBtoTb
                 Else
                     AddLog(txtMDBFile.Text.Trim & "に接続しました.", True, False, "")
 
-                    MDBGetSysemList = eRetCode.ok
+                    MDBGetSystemList = eRetCode.ok
                 End If
 
             Catch ex As Exception
@@ -139,7 +139,7 @@ Partial Public Class frmDBtoTb
         ' The result is ok only when no message was set. An exception or an empty list both end up
         ' in a message box as well as in the log.
         If strMsg.Length = 0 Then
-            MDBGetSysemList = eRetCode.ok
+            MDBGetSystemList = eRetCode.ok
         Else
             MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return eRetCode.failed

@@ -86,7 +86,7 @@ Partial Class frmDBtoTb
         Me.Label10 = New System.Windows.Forms.Label()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.Label12 = New System.Windows.Forms.Label()
-        Me.panSQLSerrver = New System.Windows.Forms.Panel()
+        Me.panSQLServer = New System.Windows.Forms.Panel()
         Me.txtSQLServerPort = New System.Windows.Forms.TextBox()
         Me.Label14 = New System.Windows.Forms.Label()
         Me.txtSQLServerDBname = New System.Windows.Forms.TextBox()
@@ -103,7 +103,7 @@ Partial Class frmDBtoTb
         Me.panRevMDB.SuspendLayout()
         Me.panOracle.SuspendLayout()
         Me.panMySQL.SuspendLayout()
-        Me.panSQLSerrver.SuspendLayout()
+        Me.panSQLServer.SuspendLayout()
         Me.panSelect.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -807,27 +807,27 @@ Partial Class frmDBtoTb
         Me.Label12.TabIndex = 4
         Me.Label12.Text = "Host name"
         '
-        'panSQLSerrver
+        'panSQLServer
         '
-        Me.panSQLSerrver.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.panSQLSerrver.Controls.Add(Me.txtSQLServerPort)
-        Me.panSQLSerrver.Controls.Add(Me.Label14)
-        Me.panSQLSerrver.Controls.Add(Me.txtSQLServerDBname)
-        Me.panSQLSerrver.Controls.Add(Me.txtSQLServerPassword)
-        Me.panSQLSerrver.Controls.Add(Me.txtSQLServerUserName)
-        Me.panSQLSerrver.Controls.Add(Me.txtSQLServerHostName)
-        Me.panSQLSerrver.Controls.Add(Me.Label15)
-        Me.panSQLSerrver.Controls.Add(Me.Label16)
-        Me.panSQLSerrver.Controls.Add(Me.Label17)
-        Me.panSQLSerrver.Controls.Add(Me.Label18)
-        Me.panSQLSerrver.Controls.Add(Me.Label13)
-        Me.panSQLSerrver.Controls.Add(Me.cmdSQLServerClear)
-        Me.panSQLSerrver.Controls.Add(Me.cmdSQLServerOpenDBlist)
-        Me.panSQLSerrver.Controls.Add(Me.cmdSQLServerConnect)
-        Me.panSQLSerrver.Location = New System.Drawing.Point(865, 4)
-        Me.panSQLSerrver.Name = "panSQLSerrver"
-        Me.panSQLSerrver.Size = New System.Drawing.Size(212, 178)
-        Me.panSQLSerrver.TabIndex = 25
+        Me.panSQLServer.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.panSQLServer.Controls.Add(Me.txtSQLServerPort)
+        Me.panSQLServer.Controls.Add(Me.Label14)
+        Me.panSQLServer.Controls.Add(Me.txtSQLServerDBname)
+        Me.panSQLServer.Controls.Add(Me.txtSQLServerPassword)
+        Me.panSQLServer.Controls.Add(Me.txtSQLServerUserName)
+        Me.panSQLServer.Controls.Add(Me.txtSQLServerHostName)
+        Me.panSQLServer.Controls.Add(Me.Label15)
+        Me.panSQLServer.Controls.Add(Me.Label16)
+        Me.panSQLServer.Controls.Add(Me.Label17)
+        Me.panSQLServer.Controls.Add(Me.Label18)
+        Me.panSQLServer.Controls.Add(Me.Label13)
+        Me.panSQLServer.Controls.Add(Me.cmdSQLServerClear)
+        Me.panSQLServer.Controls.Add(Me.cmdSQLServerOpenDBlist)
+        Me.panSQLServer.Controls.Add(Me.cmdSQLServerConnect)
+        Me.panSQLServer.Location = New System.Drawing.Point(865, 4)
+        Me.panSQLServer.Name = "panSQLServer"
+        Me.panSQLServer.Size = New System.Drawing.Size(212, 178)
+        Me.panSQLServer.TabIndex = 25
         '
         'txtSQLServerPort
         '
@@ -944,7 +944,7 @@ Partial Class frmDBtoTb
         Me.ClientSize = New System.Drawing.Size(1121, 681)
         Me.Controls.Add(Me.lstSQLServerList)
         Me.Controls.Add(Me.panSelect)
-        Me.Controls.Add(Me.panSQLSerrver)
+        Me.Controls.Add(Me.panSQLServer)
         Me.Controls.Add(Me.lstMySQLDbList)
         Me.Controls.Add(Me.panMySQL)
         Me.Controls.Add(Me.cmdOpenTb)
@@ -971,8 +971,8 @@ Partial Class frmDBtoTb
         Me.panOracle.PerformLayout()
         Me.panMySQL.ResumeLayout(False)
         Me.panMySQL.PerformLayout()
-        Me.panSQLSerrver.ResumeLayout(False)
-        Me.panSQLSerrver.PerformLayout()
+        Me.panSQLServer.ResumeLayout(False)
+        Me.panSQLServer.PerformLayout()
         Me.panSelect.ResumeLayout(False)
         Me.panSelect.PerformLayout()
         Me.ResumeLayout(False)
@@ -1034,7 +1034,7 @@ Partial Class frmDBtoTb
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents cmdMySQLConnect As System.Windows.Forms.Button
     Friend WithEvents lstMySQLDbList As System.Windows.Forms.ListBox
-    Friend WithEvents panSQLSerrver As System.Windows.Forms.Panel
+    Friend WithEvents panSQLServer As System.Windows.Forms.Panel
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents cmdSQLServerClear As System.Windows.Forms.Button
     Friend WithEvents cmdSQLServerOpenDBlist As System.Windows.Forms.Button

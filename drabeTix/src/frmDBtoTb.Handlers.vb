@@ -18,7 +18,7 @@ Partial Public Class frmDBtoTb
 
             ' On failure the reverse button stays hidden, so a reverse can only start against a
             ' list that was read.
-            pRetVal = MDBGetSysemList(Me.txtMDBFull.Text.Trim)
+            pRetVal = MDBGetSystemList(Me.txtMDBFull.Text.Trim)
 
             If pRetVal = eRetCode.failed Then
                 '　取得に失敗した?? 
@@ -146,7 +146,7 @@ Partial Public Class frmDBtoTb
                         pRetVal = ORADBtoMDBReverse(Me.txtMDBFull.Text, strSelectSystem)
                     ElseIf Me.panMySQL.Visible Then
                         pRetVal = MySQLDBtoMDBReverse(Me.txtMDBFull.Text, strSelectSystem)
-                    ElseIf Me.panSQLSerrver.Visible Then
+                    ElseIf Me.panSQLServer.Visible Then
                         pRetVal = SQLServerDBtoMDBReverse(Me.txtMDBFull.Text, strSelectSystem)
                     End If
                     '                  前回設定の保存
@@ -187,7 +187,7 @@ Partial Public Class frmDBtoTb
         '               前処理
         Me.panOracle.Enabled = True
         Me.panMySQL.Enabled = True
-        Me.panSQLSerrver.Enabled = True
+        Me.panSQLServer.Enabled = True
         Me.panSelect.Enabled = True
         Me.txtOraHostName.Focus()
         Me.panRevMDB.Enabled = False
@@ -211,7 +211,7 @@ Partial Public Class frmDBtoTb
             ElseIf Me.panMySQL.Visible Then
                 mMySQLConn.Close()
                 mMySQLConn.Dispose()
-            ElseIf Me.panSQLSerrver.Visible Then
+            ElseIf Me.panSQLServer.Visible Then
                 mSQLServerConn.Close()
                 mSQLServerConn.Dispose()
             End If
@@ -303,8 +303,8 @@ Partial Public Class frmDBtoTb
         End If
         pEnabledCommandBoutton(Me, True, False, True)
         pShowMessageLabel(Me, Me.lblMessage, False, "接続中です...", 3)
-        Me.panSQLSerrver.Enabled = Not (Me.panRevMDB.Enabled)
-        Me.panSelect.Enabled = (Me.panSQLSerrver.Enabled)
+        Me.panSQLServer.Enabled = Not (Me.panRevMDB.Enabled)
+        Me.panSelect.Enabled = (Me.panSQLServer.Enabled)
         mbolEvents = False
     End Sub
     Private Sub cmdMySQLOpenDBlist_Click(sender As System.Object, e As System.EventArgs) Handles cmdMySQLOpenDBlist.Click
@@ -363,7 +363,7 @@ Partial Public Class frmDBtoTb
     Private Sub cmdSQLServerClear_Click(sender As System.Object, e As System.EventArgs) Handles cmdSQLServerClear.Click
         SQLServerControlDefault(True)
     End Sub
-    Private Sub lstDbList_DoubleClick(sender As System.Object, e As System.EventArgs) Handles lstOraDbList.DoubleClick
+    Private Sub lstOraDbList_DoubleClick(sender As System.Object, e As System.EventArgs) Handles lstOraDbList.DoubleClick
         ' Double-clicks that arrive before the form is shown are ignored.
         If mbolShown = False Then Exit Sub
 
@@ -480,14 +480,14 @@ Partial Public Class frmDBtoTb
             ' not selected, so a selected error line keeps the normal highlight.
             If targetText.IndexOf(mMSG_INFO) > -1 Then
                 brush = Brushes.Black
-                e.Graphics.FillRectangle(Brushes.LightBlue, New RectangleF(CType(e.Bounds.X, Single), CType(e.Bounds.Y, Single), CType(e.Bounds.Width, Single), CType(e.Bounds.Height, Single)))
+                e.Graphics.FillRectangle(Brushes.LightBlue, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
 
             ElseIf targetText.IndexOf(mMSG_ERROR) > -1 And (e.State And DrawItemState.Selected) = 0 Then
                 brush = Brushes.Red
-                e.Graphics.FillRectangle(Brushes.LightGray, New RectangleF(CType(e.Bounds.X, Single), CType(e.Bounds.Y, Single), CType(e.Bounds.Width, Single), CType(e.Bounds.Height, Single)))
+                e.Graphics.FillRectangle(Brushes.LightGray, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
             End If
 
-            e.Graphics.DrawString(CType(lstLog.Items(e.Index), String), e.Font, brush, New RectangleF(CType(e.Bounds.X, Single), CType(e.Bounds.Y, Single), CType(e.Bounds.Width, Single), CType(e.Bounds.Height, Single)))
+            e.Graphics.DrawString(CType(lstLog.Items(e.Index), String), e.Font, brush, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
             e.DrawFocusRectangle()
             foreBrush.Dispose()
         Catch ex As Exception
@@ -548,7 +548,7 @@ Partial Public Class frmDBtoTb
                 pShowMessageLabel(Me, Me.lblMessage, True, "取得中です...", 3)
 
                 ' Unlike the button path, saved reverse settings are not loaded here.
-                pRetVal = MDBGetSysemList(Me.txtMDBFull.Text.Trim)
+                pRetVal = MDBGetSystemList(Me.txtMDBFull.Text.Trim)
                 If pRetVal = eRetCode.failed Then
                     '　取得に失敗した?? 
                     Me.cmdReverse.Visible = False
@@ -580,7 +580,7 @@ Partial Public Class frmDBtoTb
             ' decide which database to use.
             Me.panOracle.Visible = True
             Me.panMySQL.Visible = False
-            Me.panSQLSerrver.Visible = False
+            Me.panSQLServer.Visible = False
         Else
             Me.rdoOra.BackColor = Me.BackColor
         End If
@@ -591,7 +591,7 @@ Partial Public Class frmDBtoTb
             mSelectDBName = Me.rdoMySQL.Text
             Me.panOracle.Visible = False
             Me.panMySQL.Visible = True
-            Me.panSQLSerrver.Visible = False
+            Me.panSQLServer.Visible = False
         Else
             Me.rdoMySQL.BackColor = Me.BackColor
         End If
@@ -602,7 +602,7 @@ Partial Public Class frmDBtoTb
             mSelectDBName = Me.rdoSQLServer.Text
             Me.panOracle.Visible = False
             Me.panMySQL.Visible = False
-            Me.panSQLSerrver.Visible = True
+            Me.panSQLServer.Visible = True
         Else
             Me.rdoSQLServer.BackColor = Me.BackColor
         End If
@@ -622,7 +622,6 @@ Partial Public Class frmDBtoTb
         Dim strMsg As String = ""
         Dim strAdd As String = Me.cmbAddString.Text.Trim
         Dim intLen As Integer = strAdd.Length
-        Dim bolErrEnd As Boolean = False
 
         Try
             ' The "none" entry means no added text, so every check is skipped.
@@ -662,7 +661,6 @@ Partial Public Class frmDBtoTb
         Catch ex As Exception
             strMsg = "ChkForm.でエラーがありました."
             strMsg &= vbCrLf & " " & ex.Message
-            bolErrEnd = True
         End Try
 
 
@@ -723,10 +721,8 @@ Partial Public Class frmDBtoTb
         Dim strFull As String = ""
         Dim strLine As String
         Dim intPos As Integer = 0
-        Dim sngFind As Double = 0
         Dim strTitle As String
         Dim strValue As String = ""
-        Dim sngValue As Double = 0
         Dim bolValue As Boolean = False
 
         Dim strDBSysWith As String = ""
@@ -798,7 +794,6 @@ Partial Public Class frmDBtoTb
                                 Else
                                     bolValue = False
                                 End If
-                                sngValue = pIn2Number(strValue)
                                 Select Case strTitle
                                     Case "REVERSE_TO_SYSTEM:"
                                         ' Only a system that is already in the list can be

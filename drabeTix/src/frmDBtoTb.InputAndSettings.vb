@@ -175,7 +175,7 @@ Partial Public Class frmDBtoTb
     Private Function pDBDateSQL(
                                 ByVal datDate As Date _
                      , Optional ByVal strFormat As String = "yyyy/MM/dd HH:mm:ss") As String
-        Return pDATE & datDate.ToString(strFormat) & pDATE
+        Return mDATE_QUOTE & datDate.ToString(strFormat) & mDATE_QUOTE
     End Function
 #End Region
 
@@ -478,17 +478,14 @@ Partial Public Class frmDBtoTb
     Private Sub GetSaveFormSetting(ByVal bolGet As eGetSave)
 
         Dim strPath As String = pGetPath2GalratecAppSettingExeRoute()
-        Dim iFileNo As Integer
         Dim strWorkFile As String
         Dim strText As String
         Dim intPosi As Integer = 0
-        Dim dblTemp As Double = 0
         Dim strField As String
         Dim strTemp As String = ""
         Dim dblVal As Double = 0
         Dim bolVal As Boolean = False
 
-        iFileNo = FreeFile()
         strWorkFile = pAdd_PathFile(strPath, pGetApp2RouteExecuteName() & "_" & Me.Name & ".ini")
 
         If bolGet = eGetSave.eGet Then

@@ -32,7 +32,7 @@ Partial Public Class frmDBtoTb
 
         ' Field values are joined into the connection string as typed, after trimming.
         mysqlConn_str = "Server=" & HostName & ";"
-        mysqlConn_str = mysqlConn_str & "Port=" & Port.ToString & ";"
+        mysqlConn_str = mysqlConn_str & "Port=" & Port & ";"
         mysqlConn_str = mysqlConn_str & "Database=" & Database & ";"
         mysqlConn_str = mysqlConn_str & "User ID=" & UserNm & ";"
         mysqlConn_str = mysqlConn_str & "Password=" & Passwd & ";"
@@ -47,7 +47,7 @@ Partial Public Class frmDBtoTb
         strDispDBName = strDispDBName & vbTab & mSPACE100 & UserNm
         strDispDBName = strDispDBName & vbTab & mSPACE100
         ' 右に100文字スペース
-        strDispDBName = strDispDBName & vbTab & mSPACE100 & Port.ToString
+        strDispDBName = strDispDBName & vbTab & mSPACE100 & Port
 
         Try
 
@@ -85,13 +85,13 @@ Partial Public Class frmDBtoTb
         Dim strMsg As String = ""
         Dim intI As Integer = 0
         Dim strTABLE_NAME As String = ""
-        Dim strReverseTABLE_NME As String = ""
+        Dim strReverseTABLE_NAME As String = ""
         Dim intDBNAME_LEN As Integer = 0
-        Dim strLen As String = ""
+        Dim strShortName As String = ""
         Dim CommandM As New MySqlCommand()
         Dim readerM As MySqlDataReader = Nothing
         Dim strSchema As String = txtMySQLSchema.Text.Trim
-        Dim lisSchema As New List(Of minfTable)
+        Dim lisTable As New List(Of minfTable)
         Dim infTable As minfTable
 
         Dim strCOLUMN_NAME As String = ""
@@ -116,7 +116,7 @@ Partial Public Class frmDBtoTb
         Dim strAddStringBefore As String = ""
         Dim strAddStringAfter As String = ""
 
-        Dim bolTableMasterExis As Boolean = False
+        Dim bolTableMasterExist As Boolean = False
         Dim intREVERSE_DB As Integer = 0
         Dim bolReverseDB As Boolean = False
 
@@ -200,36 +200,36 @@ Partial Public Class frmDBtoTb
             Do While readerM.Read = True
                 infTable.strTableName = pIn2String(readerM("TABLE_NAME"), False, "", False)
                 infTable.strComment = pIn2String(readerM("TABLE_COMMENT"), False, "", False)
-                lisSchema.Add(infTable)
+                lisTable.Add(infTable)
             Loop
             ' The whole table list is read and its reader closed before any per-table query,
             ' because CommandM reuses the one MySQL connection, which allows only one open reader
             ' at a time.
             readerM.Close()
-            If lisSchema.Count = 0 Then
+            If lisTable.Count = 0 Then
                 strMsg = strSchema & ".にテーブルはありませんでした."
                 AddLog(strMsg, False, True, "")
                 GoTo EXIT_PROC
             End If
-            strMsg = strSchema & ".に " & lisSchema.Count.ToString("#,0") & " のテーブルがありました."
+            strMsg = strSchema & ".に " & lisTable.Count.ToString("#,0") & " のテーブルがありました."
             AddLog(strMsg, False, False, "")
             ' The maximum is Count + 1, so the values 0 to Count - 1 set in the loop always stay
             ' in range.
-            Me.objProgressBar.Maximum = lisSchema.Count + 1
+            Me.objProgressBar.Maximum = lisTable.Count + 1
             Me.objProgressBar.Minimum = 0
             Me.objProgressBar.Value = 0
 
 
-            For intI = 0 To lisSchema.Count - 1
-                strTABLE_NAME = lisSchema.Item(intI).strTableName
-                strReverseTABLE_NME = strAddStringBefore & lisSchema.Item(intI).strTableName & strAddStringAfter
-                strCOLUMN_COMMENT = lisSchema.Item(intI).strComment
+            For intI = 0 To lisTable.Count - 1
+                strTABLE_NAME = lisTable.Item(intI).strTableName
+                strReverseTABLE_NAME = strAddStringBefore & lisTable.Item(intI).strTableName & strAddStringAfter
+                strCOLUMN_COMMENT = lisTable.Item(intI).strComment
 
                 ' 略名 is the first 20 characters of the prefixed name, trimmed. A 25-character name
                 ' keeps characters 1 to 20, and a shorter name is kept whole.
-                intDBNAME_LEN = strReverseTABLE_NME.Length
+                intDBNAME_LEN = strReverseTABLE_NAME.Length
                 If intDBNAME_LEN > 20 Then intDBNAME_LEN = 20
-                strLen = strReverseTABLE_NME.Substring(0, intDBNAME_LEN).Trim
+                strShortName = strReverseTABLE_NAME.Substring(0, intDBNAME_LEN).Trim
 
                 lblMessageStatus.Text = " " & strTABLE_NAME & " 処理中です..."
                 AddLog(" Reverce : " & strTABLE_NAME, False, False, "")
@@ -301,10 +301,10 @@ Partial Public Class frmDBtoTb
                 mdbCommand.Parameters.AddWithValue("@システム名", strSystemNm)
                 mdbReader = mdbCommand.ExecuteReader
                 If mdbReader.HasRows = False Then
-                    bolTableMasterExis = False
+                    bolTableMasterExist = False
                 Else
                     mdbReader.Read()
-                    bolTableMasterExis = True
+                    bolTableMasterExist = True
                     lngTableID = pIn2Number(mdbReader("ID"))
                     intREVERSE_DB = pIn2Number(mdbReader("REVERSE_DB"))
                     ' A REVERSE_DB of zero marks a standard table. Such a table only gets its
@@ -318,7 +318,7 @@ Partial Public Class frmDBtoTb
                 End If
                 mdbReader.Close()
 
-                If bolTableMasterExis = True Then
+                If bolTableMasterExist = True Then
                     strSQL_Select = "UPDATE MAS_TABLEINFO"
                     strSQL_Select &= " SET "
                     ' OleDb ignores parameter names and binds values to the ? marks by position,
@@ -334,13 +334,13 @@ Partial Public Class frmDBtoTb
                         If chkNameJPN.Checked = False Then
                             mdbCommand.Parameters.AddWithValue("@日本語名", strTABLE_NAME)
                         Else
-                            mdbCommand.Parameters.AddWithValue("@日本語名", strReverseTABLE_NME)
+                            mdbCommand.Parameters.AddWithValue("@日本語名", strReverseTABLE_NAME)
                         End If
                         strSQL_Select &= ",現在数  = " & dblGetCNT.ToString
                     End If
                     strSQL_Select &= " ,現在保持      = 1"
                     strSQL_Select &= " ,テーブル名    = ?"
-                    mdbCommand.Parameters.AddWithValue("@テーブル名", strReverseTABLE_NME)
+                    mdbCommand.Parameters.AddWithValue("@テーブル名", strReverseTABLE_NAME)
                     strSQL_Select &= " ,ファイル種別  = 'MySQL'"
                     strSQL_Select &= " WHERE ID       =  " & lngTableID.ToString
                     mdbCommand.CommandText = strSQL_Select
@@ -372,14 +372,14 @@ Partial Public Class frmDBtoTb
                     strSQL_Select &= " ,?"
                     mdbCommand.Parameters.AddWithValue("@画面名等", strTABLE_NAME)
                     strSQL_Select &= " ,?"
-                    mdbCommand.Parameters.AddWithValue("@テーブル名", strReverseTABLE_NME)
+                    mdbCommand.Parameters.AddWithValue("@テーブル名", strReverseTABLE_NAME)
                     strSQL_Select &= " ,?" '日本語名
                     ' chkNameJPN chooses whether 日本語名 holds the server name or the prefixed name,
                     ' the same rule the update uses.
                     If chkNameJPN.Checked = False Then
                         mdbCommand.Parameters.AddWithValue("@日本語名", strTABLE_NAME)
                     Else
-                        mdbCommand.Parameters.AddWithValue("@日本語名", strReverseTABLE_NME)
+                        mdbCommand.Parameters.AddWithValue("@日本語名", strReverseTABLE_NAME)
                     End If
                     strSQL_Select &= " ,?"
                     mdbCommand.Parameters.AddWithValue("@分類", GetTableNameTo分類(strTABLE_NAME))
@@ -403,7 +403,7 @@ Partial Public Class frmDBtoTb
                     ' table and refresh its details.
                     strSQL_Select &= " ,-1"
                     strSQL_Select &= " ,?"
-                    mdbCommand.Parameters.AddWithValue("@略名", strLen)
+                    mdbCommand.Parameters.AddWithValue("@略名", strShortName)
                     strSQL_Select &= " ,'適時'"
                     strSQL_Select &= " , " & dblGetCNT.ToString
                     strSQL_Select &= " , 1"

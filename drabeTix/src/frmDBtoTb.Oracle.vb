@@ -14,7 +14,6 @@ Partial Public Class frmDBtoTb
         Dim strUserName As String = pIn2String(txtOraUserName.Text.Trim, False, "", False)
         Dim strPassWord As String = pIn2String(txtOraPassword.Text.Trim, False, "", False)
         '
-        Dim prm_ODP As String = ""
         Dim strEntry As String = ""
         lstOraDbList.Visible = False
         mbolConnectDB = False
@@ -24,9 +23,9 @@ Partial Public Class frmDBtoTb
         ' The password field stays empty: the list is saved as plain text.
         strEntry = strEntry & vbTab & mSPACE100
         strEntry = strEntry & vbTab & mSPACE100 & strInstance
-        strEntry = strEntry & vbTab & mSPACE100 & strPort.ToString
+        strEntry = strEntry & vbTab & mSPACE100 & strPort
 
-        strHostName = strHostName & ":" & strPort.ToString & "/" & strInstance
+        strHostName = strHostName & ":" & strPort & "/" & strInstance
 
         Dim ret As eRetCode
         ret = pODPOraConnect(strUserName, strPassWord, strHostName _
@@ -59,7 +58,7 @@ Partial Public Class frmDBtoTb
         Dim bolExist As Boolean = False
         Dim strOraTableName As String = ""
         Dim strNewTableName As String = ""
-        Dim strF1 As String = ""
+        Dim strShortName As String = ""
         Dim intKeta As Integer = 0
         Dim strLog As String = ""
         Dim intReverseDB As Integer = 0
@@ -76,13 +75,11 @@ Partial Public Class frmDBtoTb
         Dim intFieldNo As Integer = 0
         Dim strFLPrimaryKey As String = ""
         Dim strDataType As String = ""
-        Dim strSintaxDataType As String = ""
-        Dim intFLProcisonNum As Integer = 0
+        Dim intFLPrecisionNum As Integer = 0
         Dim intFLScaleNum As Integer = 0
         Dim strDefault As String = ""
         Dim strNOT_NULL As String = ""
-        Dim pTableComments As String = ""
-        Dim pTableName() As String = Nothing
+        Dim strComments As String = ""
         Dim dblCOUNT As Double = 0
 
         ' Taken once per run, so every row written in one import shares one timestamp. It is
@@ -96,14 +93,13 @@ Partial Public Class frmDBtoTb
         Dim strSQL As String = ""
         Dim lngTableID As Long = 0
 
-        ' Comments are cut to this many characters, but the Substring calls use the literal 254,
-        ' so both must change together.
+        ' Comments are cut to this many characters.
         Dim FLMaxLength As Integer = 254
 
-        Dim idxStringAdd As String = ""
-        Dim idxStringAddELM As String = ""
+        Dim strAddStringBefore As String = ""
+        Dim strAddStringAfter As String = ""
 
-        Dim bolRePrexist As Boolean = False
+        Dim bolReverseDB As Boolean = False
 
         ' インデックス
         Dim infIdx As New List(Of minfIndex)
@@ -126,15 +122,15 @@ Partial Public Class frmDBtoTb
             ' ORDERS gives T_ORDERS.
             Case mMSG_NON
                 ' 選択されている
-                idxStringAdd = ""
-                idxStringAddELM = ""
+                strAddStringBefore = ""
+                strAddStringAfter = ""
             Case Else
                 If cmbAddPos.Text = mMSG_BEFORE Then
-                    idxStringAdd = cmbAddString.Text.Trim
-                    idxStringAddELM = ""
+                    strAddStringBefore = cmbAddString.Text.Trim
+                    strAddStringAfter = ""
                 Else
-                    idxStringAdd = ""
-                    idxStringAddELM = cmbAddString.Text.Trim
+                    strAddStringBefore = ""
+                    strAddStringAfter = cmbAddString.Text.Trim
                 End If
         End Select
 
@@ -205,20 +201,20 @@ Partial Public Class frmDBtoTb
                             ' 画面名等
                             strOraTableName = infTable(intTblCount).strTableName
                             ' テーブル名
-                            strNewTableName = idxStringAdd & infTable(intTblCount).strTableName & idxStringAddELM
+                            strNewTableName = strAddStringBefore & infTable(intTblCount).strTableName & strAddStringAfter
                             ' コメント
-                            pTableComments = infTable(intTblCount).strComment
+                            strComments = infTable(intTblCount).strComment
                             ' 制御文字を置き換え
-                            If pTableComments.Length > 0 Then pTableComments = pReplaceDbInvalidChar(pTableComments, 0)
+                            If strComments.Length > 0 Then strComments = pReplaceDbInvalidChar(strComments, 0)
                             ' 最大文字数へ調整
-                            If pTableComments.Length > FLMaxLength Then pTableComments = pTableComments.Substring(0, 254)
+                            If strComments.Length > FLMaxLength Then strComments = strComments.Substring(0, FLMaxLength)
 
                             ' 略名
                             intKeta = strNewTableName.Length
                             ' 略名 holds at most the first 20 characters of the new name, trimmed. A
                             ' 25-character name keeps characters 1 to 20.
                             If intKeta > 20 Then intKeta = 20
-                            strF1 = strNewTableName.Substring(0, intKeta).Trim
+                            strShortName = strNewTableName.Substring(0, intKeta).Trim
 
                             ' 実行中の表示変更
                             lblMessageStatus.Text = " " & strOraTableName & " 処理中です..."
@@ -326,9 +322,9 @@ Partial Public Class frmDBtoTb
                                     ' import and its details may be overwritten.
                                     intReverseDB = CInt(pIn2Number(objDR_O("REVERSE_DB")))
                                     If intReverseDB = 0 Then
-                                        bolRePrexist = False
+                                        bolReverseDB = False
                                     Else
-                                        bolRePrexist = True
+                                        bolReverseDB = True
                                     End If
                                 End If
                                 objDR_O.Close()
@@ -340,7 +336,7 @@ Partial Public Class frmDBtoTb
                                     ' REVERSE_DB = 0 marks a row kept as standard. Only 現在数, テーブル名
                                     ' and ファイル種別 change, 日本語名 is left as is, and its column rows
                                     ' are not rebuilt below.
-                                    If bolRePrexist = False Then
+                                    If bolReverseDB = False Then
                                         strSQL = strSQL & " 現在数  = " & dblCOUNT.ToString
                                     Else
                                         If chkNameJPN.Checked = False Then
@@ -392,10 +388,10 @@ Partial Public Class frmDBtoTb
                                     strSQL = strSQL & " ,'" & Replace(GetTableNameTo分類(strOraTableName), "'", "''") & "'"
                                     ' An empty table comment becomes "Reverse : " plus the Oracle
                                     ' name in 概要.
-                                    If pTableComments.Length = 0 Then
+                                    If strComments.Length = 0 Then
                                         strSQL = strSQL & " ,'Reverse : " & Replace(strOraTableName, "'", "''") & "'"
                                     Else
-                                        strSQL = strSQL & " ,'" & Replace(pTableComments, "'", "''") & "'"
+                                        strSQL = strSQL & " ,'" & Replace(strComments, "'", "''") & "'"
                                     End If
                                     strSQL = strSQL & " ,'Server'"
                                     strSQL = strSQL & " ,'Oracle'"
@@ -407,7 +403,7 @@ Partial Public Class frmDBtoTb
                                     ' -1 is the Access value for True and marks the row as created
                                     ' by reverse import; 修正許可 and 削除フラグ start as 0.
                                     strSQL = strSQL & " ,-1"
-                                    strSQL = strSQL & " ,'" & Replace(strF1, "'", "''") & "'"
+                                    strSQL = strSQL & " ,'" & Replace(strShortName, "'", "''") & "'"
                                     strSQL = strSQL & " ,'適時'"
                                     strSQL = strSQL & " , " & dblCOUNT.ToString
                                     strSQL = strSQL & " , 1"
@@ -434,11 +430,11 @@ Partial Public Class frmDBtoTb
                                     objDR_O.Close()
                                     ' The row just inserted carries REVERSE_DB = -1, so it is
                                     ' treated as a reverse row and gets its columns.
-                                    bolRePrexist = True
+                                    bolReverseDB = True
                                 End If
 
                                 ' リバースエンジニアリングか
-                                If bolRePrexist = False Then
+                                If bolReverseDB = False Then
                                     strMessage = strNewTableName & ".は、標準(リバースでない)として登録されています."
                                     AddLog(strMessage, False, True, mMSG_INFO)
                                 ElseIf lngTableID = 0 Then
@@ -457,24 +453,23 @@ Partial Public Class frmDBtoTb
                                         intFieldNo = CInt(pIn2Number(objDR("column_id")))
                                         strFLPrimaryKey = pIn2String(objDR("ICOLUMN_NAME"), False, "", False).ToLower
                                         strDataType = pIn2String(objDR("DATA_TYPE"), False, "", False)
-                                        intFLProcisonNum = CInt(pIn2Number(objDR("DATA_PRECISION")))
+                                        intFLPrecisionNum = CInt(pIn2Number(objDR("DATA_PRECISION")))
                                         intFLScaleNum = CInt(pIn2Number(objDR("DATA_SCALE")))
                                         ' When DATA_PRECISION reads as 0, as for character
                                         ' columns, DATA_LENGTH takes its place for both 整数桁数 and
                                         ' 長さ. VARCHAR2(30) stores 30 in both, while NUMBER(10,2)
                                         ' stores 10 and scale 2.
-                                        If intFLProcisonNum = 0 Then intFLProcisonNum = CInt(pIn2Number(objDR("DATA_LENGTH")))
-                                        strSintaxDataType = ""
+                                        If intFLPrecisionNum = 0 Then intFLPrecisionNum = CInt(pIn2Number(objDR("DATA_LENGTH")))
                                         strDefault = pIn2String(objDR("DATA_DEFAULT"), False, "", False)
                                         strNOT_NULL = pIn2String(objDR("NULLABLE"), False, "", False)
                                         ' The table comment variable is reused for column
                                         ' comments. It is reloaded from infTable at the top of
                                         ' each table, so nothing carries over between tables.
-                                        pTableComments = pIn2String(objDR("COMMENTS"), False, "", False)
+                                        strComments = pIn2String(objDR("COMMENTS"), False, "", False)
                                         ' 制御文字を置き換え
-                                        If pTableComments.Length > 0 Then pTableComments = pReplaceDbInvalidChar(pTableComments, 0)
+                                        If strComments.Length > 0 Then strComments = pReplaceDbInvalidChar(strComments, 0)
                                         ' 最大文字数へ調整
-                                        If pTableComments.Length > FLMaxLength Then pTableComments = pTableComments.Substring(0, 254)
+                                        If strComments.Length > FLMaxLength Then strComments = strComments.Substring(0, FLMaxLength)
 
                                         strSQL = " InSert Into MAS_TABLEDETAILES ( "
                                         strSQL = strSQL & "   ID"
@@ -517,10 +512,10 @@ Partial Public Class frmDBtoTb
                                         Else
                                             strSQL = strSQL & " ,'" & Replace(strDataType.Trim.ToUpper, "'", "''") & "'"
                                         End If
-                                        strSQL = strSQL & " ,  " & intFLProcisonNum.ToString
+                                        strSQL = strSQL & " ,  " & intFLPrecisionNum.ToString
                                         strSQL = strSQL & " ,  " & intFLScaleNum.ToString
-                                        strSQL = strSQL & " ,  " & intFLProcisonNum.ToString
-                                        strSQL = strSQL & " ,'" & Replace(pTableComments, "'", "''") & "'"
+                                        strSQL = strSQL & " ,  " & intFLPrecisionNum.ToString
+                                        strSQL = strSQL & " ,'" & Replace(strComments, "'", "''") & "'"
                                         ' NULLABLE is 'Y' or 'N' in the Oracle dictionary;
                                         ' anything but Y is stored as NOT NULL.
                                         If strNOT_NULL.ToUpper = "Y" Then

@@ -16,7 +16,7 @@ Partial Public Class frmDBtoTb
         Dim strDBPASSWORD As String = pIn2String(txtSQLServerPassword.Text.Trim, False, "", False)
         Dim strDBNAME As String = pIn2String(txtSQLServerDBname.Text.Trim, False, "", False)
 
-        Dim strConectionString As String = ""
+        Dim strConnectionString As String = ""
         Dim strMSG_List As String = ""
         lstSQLServerList.Visible = False
         ' Cleared before the attempt, so a failed open leaves mbolConnectDB False.
@@ -28,26 +28,26 @@ Partial Public Class frmDBtoTb
         ' The password field stays empty: the list is saved as plain text.
         strMSG_List &= vbTab & Me.mSPACE100
         strMSG_List &= vbTab & Me.mSPACE100 & strDBNAME
-        strMSG_List &= vbTab & Me.mSPACE100 & strDBPORT.ToString
+        strMSG_List &= vbTab & Me.mSPACE100 & strDBPORT
 
         ' Port 0 or the default 1433 leaves the port out. Any other port is added after the host
         ' name with a comma.
         If CDbl(strDBPORT) = 0 Or
            CDbl(strDBPORT) = 1433 Then
-            strConectionString = " Data Source      = " & strHOSTNAME
+            strConnectionString = " Data Source      = " & strHOSTNAME
         Else
-            strConectionString = " Data Source      = " & strHOSTNAME & "," & strDBPORT
+            strConnectionString = " Data Source      = " & strHOSTNAME & "," & strDBPORT
         End If
-        strConectionString &= ";User ID         = " & strDBUSERID
-        strConectionString &= ";Password        = " & strDBPASSWORD
-        strConectionString &= ";Initial Catalog = " & strDBNAME
+        strConnectionString &= ";User ID         = " & strDBUSERID
+        strConnectionString &= ";Password        = " & strDBPASSWORD
+        strConnectionString &= ";Initial Catalog = " & strDBNAME
         Try
             mSQLServerConn = New SqlConnection()
-            mSQLServerConn.ConnectionString = strConectionString
+            mSQLServerConn.ConnectionString = strConnectionString
             mSQLServerConn.Open()
             mbolConnectDB = True
 
-            SQLServerDbConnection = eRetCode.OK
+            SQLServerDbConnection = eRetCode.ok
             pAddListBoxItem(strMSG_List, lstSQLServerList, True, False, True, False, False, False, True)
             AddLog("SQLServer.に接続しました.", True, False, "")
             AddLog(strHOSTNAME & " : " & strDBNAME, False, False, "")
@@ -70,17 +70,15 @@ Partial Public Class frmDBtoTb
 
         Dim strMsg As String = ""
 
-        Dim lngRecCount As Integer = 0
+        Dim intTblCount As Integer = 0
 
-        Dim blnIsExits As Boolean = False
+        Dim blnIsExists As Boolean = False
 
         Dim strMDBTableNm As String = ""
         Dim strTableNm As String = ""
-        Dim strTableID As String = ""
+        Dim strShortName As String = ""
 
         Dim intStringLen As Integer = 0
-
-        Dim intErrRowNo As Integer = 0
 
         Dim cmd As New System.Data.SqlClient.SqlCommand()
         Dim reader As System.Data.SqlClient.SqlDataReader = Nothing
@@ -92,30 +90,21 @@ Partial Public Class frmDBtoTb
 
         Dim intRowNo As Integer = 0
 
-        Dim strTCode As String = ""
-        Dim strFName As String = ""
-        Dim strKName As String = ""
-        Dim strT As String = ""
-        Dim lngL As Long = 0
-        Dim intD As Integer = 0
-        Dim intS As Integer = 0
-        Dim strDT As String = ""
-        Dim strP As String = ""
-        Dim strN As String = ""
-        Dim strR As String = ""
-        Dim strKR As String = ""
+        Dim strFieldName As String = ""
+        Dim strDataType As String = ""
+        Dim lngLength As Long = 0
+        Dim intPrecision As Integer = 0
+        Dim intScale As Integer = 0
+        Dim strDefault As String = ""
+        Dim strPrimaryKey As String = ""
+        Dim strNullable As String = ""
+        Dim strComments As String = ""
 
-        Dim strWk As String = ""
-        Dim strWk2 As String = ""
-        Dim strWk3 As String = ""
-
-        Dim aryWk() As String = Nothing
-
-        Dim lngRC As Double = 0
+        Dim dblRecCount As Double = 0
 
         Dim cnMDB As System.Data.OleDb.OleDbConnection = Nothing
         Dim cmdOle As New System.Data.OleDb.OleDbCommand()
-        Dim rederOle As System.Data.OleDb.OleDbDataReader = Nothing
+        Dim readerOle As System.Data.OleDb.OleDbDataReader = Nothing
 
         Dim strSQL As String = ""
         Dim lngID As Long = 0
@@ -123,7 +112,7 @@ Partial Public Class frmDBtoTb
         Dim mPrefix As String = ""
         Dim mSuffix As String = ""
 
-        Dim blnIsRivarseTable As Boolean = False
+        Dim blnIsReverseTable As Boolean = False
         Dim intReverseDB As Integer = 0
 
 
@@ -220,25 +209,25 @@ Partial Public Class frmDBtoTb
             objProgressBar.Minimum = 0
             objProgressBar.Value = 0
 
-            For lngRecCount = 0 To oTables.Count - 1
+            For intTblCount = 0 To oTables.Count - 1
 
-                strTableNm = oTables(lngRecCount).strTableName
+                strTableNm = oTables(intTblCount).strTableName
                 ' strTableNm is the SQL Server name, used for lookups and counts. strMDBTableNm
                 ' adds the prefix or suffix. For example, "T_" placed before "ORDERS" gives
                 ' "T_ORDERS".
-                strMDBTableNm = mPrefix & oTables(lngRecCount).strTableName & mSuffix
+                strMDBTableNm = mPrefix & oTables(intTblCount).strTableName & mSuffix
 
-                strKR = oTables(lngRecCount).strComment
-                lngID = oTables(lngRecCount).lngObjectID
+                strComments = oTables(intTblCount).strComment
+                lngID = oTables(intTblCount).lngObjectID
 
-                ' Comments are cleaned first and then cut to MAX_COMMENTS (254) characters.
+                ' Comments are cleaned first and then cut to MAX_COMMENTS characters.
                 ' Cutting after cleaning keeps the stored value within the limit.
-                If strKR.Length > 0 Then
-                    strKR = pReplaceDbInvalidChar(strKR, 0)
+                If strComments.Length > 0 Then
+                    strComments = pReplaceDbInvalidChar(strComments, 0)
                 End If
 
-                If strKR.Length > MAX_COMMENTS Then
-                    strKR = strKR.Substring(0, 254)
+                If strComments.Length > MAX_COMMENTS Then
+                    strComments = strComments.Substring(0, MAX_COMMENTS)
                 End If
 
                 ' The short name is at most the first 20 characters, then trimmed. For example,
@@ -248,20 +237,20 @@ Partial Public Class frmDBtoTb
                     intStringLen = 20
                 End If
 
-                strTableID = strMDBTableNm.Substring(0, intStringLen).Trim()
+                strShortName = strMDBTableNm.Substring(0, intStringLen).Trim()
 
                 lblMessageStatus.Text = " " & strTableNm & " 処理中です..."
 
                 AddLog(" Reverce : " & strTableNm, False, False, "")
 
-                objProgressBar.Value = lngRecCount
+                objProgressBar.Value = intTblCount
                 Application.DoEvents()
 
-                lngRC = 0
+                dblRecCount = 0
                 ' Counting rows runs COUNT(*) on every table, so it is done only when chkGetCount
                 ' is checked. Otherwise 0 is stored as 現在数.
                 If chkGetCount.Checked = False Then
-                    lngRC = 0
+                    dblRecCount = 0
                 Else
                     'レコード件数取得
                     lblMessageCount.Visible = True
@@ -275,7 +264,7 @@ Partial Public Class frmDBtoTb
                     ' Each "]" is doubled so that a name containing "]" stays one bracketed
                     ' identifier. The schema goes in front, so a table outside the login's default
                     ' schema is found too.
-                    strSQL &= " FROM [" & oTables(lngRecCount).strTableOWNER.Replace("]", "]]") & "].[" & strTableNm.Replace("]", "]]") & "]"
+                    strSQL &= " FROM [" & oTables(intTblCount).strTableOWNER.Replace("]", "]]") & "].[" & strTableNm.Replace("]", "]]") & "]"
                     cmd.CommandText = strSQL
                     ' cmd is reused for every query, so old parameters are cleared before each new
                     ' command text.
@@ -285,7 +274,7 @@ Partial Public Class frmDBtoTb
 
                     If reader.HasRows Then
                         reader.Read()
-                        lngRC = pIn2Number(reader("CNT"))
+                        dblRecCount = pIn2Number(reader("CNT"))
                     Else
 
                     End If
@@ -297,7 +286,7 @@ Partial Public Class frmDBtoTb
                 ' This returns one row per column of the table whose object_id is lngID, in
                 ' column_id order. The subquery supplies key_ordinal only for primary key columns
                 ' of the table named @TableName, matched by column name. Every other column gets
-                ' NULL there, which ends up as an empty strP.
+                ' NULL there, which ends up as an empty strPrimaryKey.
                 strSQL = " SELECT"
                 strSQL &= " c.name    as COLUMN_NAME"
                 strSQL &= " ,tp.name  as DATA_TYPE"
@@ -308,7 +297,7 @@ Partial Public Class frmDBtoTb
                 strSQL &= " ,c.column_id as column_id"
                 strSQL &= " ,df.name  as DATA_DEFAULT"
                 strSQL &= " ,ep.value as COMMENTS"
-                strSQL &= " ,pk.key_ordinal  as PK_NANE"
+                strSQL &= " ,pk.key_ordinal  as PK_NAME"
                 strSQL &= " FROM sys.columns as c"
                 strSQL &= " 	LEFT OUTER JOIN sys.tables as t"
                 strSQL &= " 		ON  c.object_id = t.object_id "
@@ -374,25 +363,25 @@ Partial Public Class frmDBtoTb
                     cmdOle.Parameters.AddWithValue("?", strTableNm)
                     cmdOle.Parameters.AddWithValue("?", If(strSystemNm, ""))
 
-                    rederOle = cmdOle.ExecuteReader()
-                    If rederOle.HasRows = False Then
-                        blnIsExits = False
+                    readerOle = cmdOle.ExecuteReader()
+                    If readerOle.HasRows = False Then
+                        blnIsExists = False
                     Else
-                        rederOle.Read()
-                        blnIsExits = True
-                        lngID = pIn2Number(rederOle("ID"))
+                        readerOle.Read()
+                        blnIsExists = True
+                        lngID = pIn2Number(readerOle("ID"))
                         ' A REVERSE_DB of zero marks a row registered by hand. Such a row only
                         ' gets 現在数, テーブル名 and ファイル種別 refreshed, and its details are left alone.
-                        intReverseDB = pIn2Number(rederOle("REVERSE_DB"))
+                        intReverseDB = pIn2Number(readerOle("REVERSE_DB"))
                         If intReverseDB = 0 Then
-                            blnIsRivarseTable = False
+                            blnIsReverseTable = False
                         Else
-                            blnIsRivarseTable = True
+                            blnIsReverseTable = True
                         End If
                     End If
-                    rederOle.Close()
+                    readerOle.Close()
 
-                    If blnIsExits = True Then
+                    If blnIsExists = True Then
                         'Update MAS_TABLEINFO
                         strSQL = "UPDATE MAS_TABLEINFO"
                         strSQL &= " SET "
@@ -401,8 +390,8 @@ Partial Public Class frmDBtoTb
                         ' same order as its "?" in the text. Here that order is 日本語名 (only for
                         ' reverse rows) and then テーブル名. Values written into the text as literals
                         ' use no parameter.
-                        If blnIsRivarseTable = False Then
-                            strSQL &= " 現在数  = " & lngRC.ToString
+                        If blnIsReverseTable = False Then
+                            strSQL &= " 現在数  = " & dblRecCount.ToString
                         Else
                             If chkNameJPN.Checked = False Then
                                 strSQL &= " 日本語名  = ?"
@@ -411,7 +400,7 @@ Partial Public Class frmDBtoTb
                                 strSQL &= " 日本語名  = ?"
                                 cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
                             End If
-                            strSQL &= ",現在数  = " & lngRC.ToString
+                            strSQL &= ",現在数  = " & dblRecCount.ToString
                         End If
                         strSQL &= " ,テーブル名    = ?"
                         cmdOle.Parameters.AddWithValue("?", strMDBTableNm)
@@ -463,17 +452,17 @@ Partial Public Class frmDBtoTb
                         cmdOle.Parameters.AddWithValue("?", If(GetTableNameTo分類(strTableNm), ""))
                         ' When the table has no comment, 概要 falls back to "Reverse : " plus the
                         ' SQL Server name.
-                        If strKR.Length = 0 Then
+                        If strComments.Length = 0 Then
                             strSQL &= " ,?"
                             cmdOle.Parameters.AddWithValue("?", "Reverse : " & strTableNm)
                         Else
                             strSQL &= " ,?"
-                            cmdOle.Parameters.AddWithValue("?", strKR)
+                            cmdOle.Parameters.AddWithValue("?", strComments)
                         End If
-                        strSQL &= " ,'" & "Server" & "'"
-                        strSQL &= " ,'" & "SQL Server" & "'"
-                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
-                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss") & ""
+                        strSQL &= " ,'Server'"
+                        strSQL &= " ,'SQL Server'"
+                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss")
+                        strSQL &= " , " & pDBDateSQL(Now, "yyyy/MM/dd HH:mm:ss")
                         strSQL &= " ,?"
                         cmdOle.Parameters.AddWithValue("?", mUserName)
                         ' 修正許可 and 削除フラグ get 0, and REVERSE_DB gets -1 (True). That REVERSE_DB
@@ -483,10 +472,10 @@ Partial Public Class frmDBtoTb
                         strSQL &= " ,0"
                         strSQL &= " ,-1"
                         strSQL &= " ,?"
-                        cmdOle.Parameters.AddWithValue("?", strTableID)
-                        strSQL &= " ,'" & "適時" & "'"
-                        strSQL &= " , " & lngRC.ToString
-                        strSQL &= " , " & "1"
+                        cmdOle.Parameters.AddWithValue("?", strShortName)
+                        strSQL &= " ,'適時'"
+                        strSQL &= " , " & dblRecCount.ToString
+                        strSQL &= " , 1"
                         strSQL &= " ) "
                         cmdOle.CommandText = strSQL
                         cmdOle.ExecuteNonQuery()
@@ -504,24 +493,24 @@ Partial Public Class frmDBtoTb
                         cmdOle.Parameters.AddWithValue("?", strTableNm)
                         cmdOle.Parameters.AddWithValue("?", If(strSystemNm, ""))
 
-                        rederOle = cmdOle.ExecuteReader()
+                        readerOle = cmdOle.ExecuteReader()
 
-                        If rederOle.HasRows = False Then
+                        If readerOle.HasRows = False Then
                         Else
-                            rederOle.Read()
-                            lngID = pIn2Number(rederOle("ID"))
+                            readerOle.Read()
+                            lngID = pIn2Number(readerOle("ID"))
 
                         End If
 
-                        rederOle.Close()
+                        readerOle.Close()
 
                         ' A row this method inserted always counts as a reverse row, so its
                         ' details are built in this same pass.
-                        blnIsRivarseTable = True
+                        blnIsReverseTable = True
 
                     End If
 
-                    If blnIsRivarseTable = False Then
+                    If blnIsReverseTable = False Then
                         strMsg = strMDBTableNm & ".は、標準(リバースでない)として登録されています."
                         AddLog(strMsg, False, True, mMSG_INFO)
 
@@ -545,28 +534,27 @@ Partial Public Class frmDBtoTb
                         Do While (reader.Read())
 
                             '項目名
-                            strFName = pIn2String(reader("COLUMN_NAME"), False, "", False)
+                            strFieldName = pIn2String(reader("COLUMN_NAME"), False, "", False)
 
                             intRowNo = pIn2Number(reader("column_id"))
 
-                            ' strP is empty except for primary key columns, and it decides the
+                            ' strPrimaryKey is empty except for primary key columns, and it decides the
                             ' [KEY] flag written below.
-                            strP = pIn2String(reader("PK_NANE"), False, "", False).ToLower()
+                            strPrimaryKey = pIn2String(reader("PK_NAME"), False, "", False).ToLower()
                             'データタイプ
-                            strT = pIn2String(reader("DATA_TYPE"), False, "", False)
-                            intD = pIn2Number(reader("DATA_PRECISION"))
-                            intS = pIn2Number(reader("DATA_SCALE"))
-                            lngL = pIn2Number(reader("DATA_LENGTH"))
-                            strDT = ""
-                            strDT = pIn2String(reader("DATA_DEFAULT"), False, "", False)
-                            strN = pIn2String(reader("NULLABLE"), False, "", False)
-                            strKR = pIn2String(reader("COMMENTS"), False, "", False)
+                            strDataType = pIn2String(reader("DATA_TYPE"), False, "", False)
+                            intPrecision = pIn2Number(reader("DATA_PRECISION"))
+                            intScale = pIn2Number(reader("DATA_SCALE"))
+                            lngLength = pIn2Number(reader("DATA_LENGTH"))
+                            strDefault = pIn2String(reader("DATA_DEFAULT"), False, "", False)
+                            strNullable = pIn2String(reader("NULLABLE"), False, "", False)
+                            strComments = pIn2String(reader("COMMENTS"), False, "", False)
                             '文字列中のＣＲ、ＬＦを変換する
-                            If strKR.Length > 0 Then
-                                strKR = pReplaceDbInvalidChar(strKR, 0)
+                            If strComments.Length > 0 Then
+                                strComments = pReplaceDbInvalidChar(strComments, 0)
                             End If
-                            If strKR.Length > MAX_COMMENTS Then
-                                strKR = strKR.Substring(0, 254)
+                            If strComments.Length > MAX_COMMENTS Then
+                                strComments = strComments.Substring(0, MAX_COMMENTS)
                             End If
 
                             strSQL = " InSert Into MAS_TABLEDETAILES ( "
@@ -593,11 +581,11 @@ Partial Public Class frmDBtoTb
                             strSQL &= " , " & intRowNo.ToString                             ' ROWNO,
                             strSQL &= " , " & intRowNo.ToString                             ' 表示順,
                             strSQL &= " ,?"                                                 ' 日本語名, 
-                            cmdOle.Parameters.AddWithValue("?", strFName)
+                            cmdOle.Parameters.AddWithValue("?", strFieldName)
                             strSQL &= " ,?"                                                 ' 項目名,
-                            cmdOle.Parameters.AddWithValue("?", strFName)
+                            cmdOle.Parameters.AddWithValue("?", strFieldName)
                             ' -1 is the Access True value, so a key column is flagged Yes.
-                            If strP.Length > 0 Then
+                            If strPrimaryKey.Length > 0 Then
                                 strSQL &= " ,-1 "                                           ' [KEY]
                             Else
                                 strSQL &= " ,0 "
@@ -605,20 +593,20 @@ Partial Public Class frmDBtoTb
                             strSQL &= " ,0"                                                 ' [INDEX],
                             If chkTypeUpper.Checked = False Then
                                 strSQL &= " ,?"                                             ' 型,
-                                cmdOle.Parameters.AddWithValue("?", strT.Trim.ToLower())
+                                cmdOle.Parameters.AddWithValue("?", strDataType.Trim.ToLower())
                             Else
                                 strSQL &= " ,?"                                             ' 型,
-                                cmdOle.Parameters.AddWithValue("?", strT.Trim.ToUpper())
+                                cmdOle.Parameters.AddWithValue("?", strDataType.Trim.ToUpper())
                             End If
                             ' DATA_PRECISION is the literal 0 in the column query, so 整数桁数 receives
                             ' 0. 少数桁数 receives c.scale and 長さ c.max_length.
-                            strSQL &= " ,  " & intD.ToString                                ' 整数桁数,
-                            strSQL &= " ,  " & intS.ToString                                ' 少数桁数,
-                            strSQL &= " ,  " & lngL.ToString                                ' 長さ,
+                            strSQL &= " ,  " & intPrecision.ToString                                ' 整数桁数,
+                            strSQL &= " ,  " & intScale.ToString                                ' 少数桁数,
+                            strSQL &= " ,  " & lngLength.ToString                                ' 長さ,
                             strSQL &= " ,?"                                                 ' 備考,
-                            cmdOle.Parameters.AddWithValue("?", strKR)
+                            cmdOle.Parameters.AddWithValue("?", strComments)
                             ' is_nullable is a bit, which reads as True or False.
-                            If strN.ToUpper = "TRUE" Then
+                            If strNullable.ToUpper = "TRUE" Then
                                 strSQL &= " ,'NULL'"                                        ' [Null値] 
                             Else
                                 strSQL &= " ,'NOT NULL'"
@@ -627,11 +615,11 @@ Partial Public Class frmDBtoTb
                             strSQL &= " ,-1"                                                    ' REVERSE_DB,       
                             ' DATA_DEFAULT holds the default constraint's name (df.name), not its
                             ' expression. A column with no default constraint gets NULL here.
-                            If strDT.Length = 0 Then
+                            If strDefault.Length = 0 Then
                                 strSQL &= " , NULL"
                             Else
                                 strSQL &= " ,?"
-                                cmdOle.Parameters.AddWithValue("?", pReplaceDbInvalidChar(strDT, 0))
+                                cmdOle.Parameters.AddWithValue("?", pReplaceDbInvalidChar(strDefault, 0))
                             End If
                             strSQL &= " , NULL"
                             strSQL &= " ) "
@@ -648,7 +636,7 @@ Partial Public Class frmDBtoTb
                 ' ExecuteReader on cmd reuses the same connection.
                 reader.Close()
 
-            Next lngRecCount
+            Next intTblCount
             SQLServerDBtoMDBReverse = eRetCode.ok
 
 
@@ -666,9 +654,9 @@ Partial Public Class frmDBtoTb
             Else
                 strTitle = "TB : " & strTableNm
             End If
-            If strFName.Length = 0 Then
+            If strFieldName.Length = 0 Then
             Else
-                strTitle &= "FD : " & strFName
+                strTitle &= "FD : " & strFieldName
             End If
 
             AddLog(strTitle, True, True, "")

@@ -3,7 +3,7 @@ Partial Public Class frmDBtoTb
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' This is set on the first Shown call so the one-time loading in frmOraToTb_Shown is never
+    ''' This is set on the first Shown call so the one-time loading in frmDBtoTb_Shown is never
     ''' repeated.
     ''' </summary>
     Private mbolShown As Boolean = False
@@ -44,7 +44,7 @@ Partial Public Class frmDBtoTb
     Private Const mMSG_ERROR As String = "[ERROR] : "
     Private Const mMSG_INFO As String = "[INFO ] : "
 
-    Private pDATE As String = "'"
+    Private mDATE_QUOTE As String = "'"
     Private mSPACE100 As String = Space(100)
 
     Private Structure minfTable
@@ -77,7 +77,7 @@ Partial Public Class frmDBtoTb
     '** 備考        : なし
     '**
     '**************************************************************************************
-    Private Sub frmOraToTb_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmDBtoTb_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '位置情報の保存
         Call basCommForm.pGetSaveFormSetting(basComm.eGetSave.eSave, Me, False, False, True, False, False, False, False, False)
         'リストの内容を保存
@@ -101,7 +101,7 @@ Partial Public Class frmDBtoTb
     '** 備考        : なし
     '**
     '**************************************************************************************
-    Private Sub frmOraToTb_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDBtoTb_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'フォームの基本サイズを指定
         Me.Width = mFORM_W
@@ -156,9 +156,9 @@ Partial Public Class frmDBtoTb
         lstMySQLDbList.Top = lstOraDbList.Top
         lstMySQLDbList.Visible = False
 
-        panSQLSerrver.Left = panOracle.Left
-        panSQLSerrver.Top = panOracle.Top
-        panSQLSerrver.Visible = False
+        panSQLServer.Left = panOracle.Left
+        panSQLServer.Top = panOracle.Top
+        panSQLServer.Visible = False
 
         lstSQLServerList.Left = lstOraDbList.Left
         lstSQLServerList.Top = lstOraDbList.Top
@@ -185,7 +185,7 @@ Partial Public Class frmDBtoTb
     '** 備考        : なし
     '**
     '**************************************************************************************
-    Private Sub frmOraToTb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmDBtoTb_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' This block runs only on the first call, so the saved connection lists are read and the
         ' user and computer names captured once. The two calls after End If run every time and
         ' leave the commands enabled with the message label hidden.
@@ -227,7 +227,7 @@ Partial Public Class frmDBtoTb
     '** 備考        : なし
     '**
     '**************************************************************************************
-    Private Sub frmESave_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmDBtoTb_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' SelectNextControl here skips controls that are not tab stops, steps into the panels'
         ' child controls, and wraps from the last control back to the first.
         If e.KeyCode = Keys.Enter Then              ' Enterキーが押されたかを調べる
