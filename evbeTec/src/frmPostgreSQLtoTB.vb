@@ -54,7 +54,7 @@ Public Class frmPostgreSQLtoTB
   Private Const mMSG_ERROR As String = "[ERROR] : "     'メッセージ表示時のヘッダー.
   Private Const mMSG_INFO As String = "[INFO]  : "      'メッセージ表示時のヘッダー.
 
-  Private pDATE As String = "'"
+  Private mDATE_QUOTE As String = "'"
 
   ''' <summary>
   ''' These 100 spaces are put in front of the password, DB name, port and full MDB path in the
@@ -75,7 +75,7 @@ Public Class frmPostgreSQLtoTB
   End Structure
 
 #Region "Private Events"
-  Private Sub frmOraToTb_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+  Private Sub frmPostgreSQLtoTB_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
     Call basCommForm.pGetSaveFormSetting(basComm.eGetSave.eSave, Me, False, False, True, False, False, False, False, False)
     Call GetSaveFormDBListPostgreSQL(basComm.eGetSave.eSave)
     Call GetSaveFormMDBList(basComm.eGetSave.eSave)
@@ -85,7 +85,7 @@ Public Class frmPostgreSQLtoTB
     mNpgSQLConn.Dispose()
   End Sub
 
-  Private Sub frmOraToTb_Load(sender As Object, e As EventArgs) Handles Me.Load
+  Private Sub frmPostgreSQLtoTB_Load(sender As Object, e As EventArgs) Handles Me.Load
     Me.Width = mFORM_W
     Me.Height = mFORM_H
 
@@ -124,7 +124,7 @@ Public Class frmPostgreSQLtoTB
   ''' The one-time setup runs only on the first Shown. The double-click handlers do nothing until
   ''' mbolShown is set.
   ''' </summary>
-  Private Sub frmOraToTb_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+  Private Sub frmPostgreSQLtoTB_Shown(sender As Object, e As EventArgs) Handles Me.Shown
     If mbolShown Then
     Else
       mbolShown = True
@@ -139,12 +139,12 @@ Public Class frmPostgreSQLtoTB
     Call basCommForm.pEnabledCommandBoutton(Me, True, False, True)
     Call basCommForm.pShowMessageLabel(Me, lblMessage, False, "接続中です...", 3)
   End Sub
-  Private Sub frmESave_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+  Private Sub frmPostgreSQLtoTB_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
     If e.KeyCode = Keys.Enter Then
       ' True means forward. Enter moves forward and Shift+Enter moves backward. Any other modifier
       ' combination also moves forward.
-      Dim bolShift As Boolean = Not CType(e.Modifiers = Keys.Shift, Boolean)
-      Me.SelectNextControl(Me.ActiveControl, bolShift, True, True, True)
+      Dim bolForward As Boolean = Not (e.Modifiers = Keys.Shift)
+      Me.SelectNextControl(Me.ActiveControl, bolForward, True, True, True)
       e.Handled = True
     Else
     End If
@@ -159,7 +159,7 @@ Public Class frmPostgreSQLtoTB
     Else
       Call basCommForm.pEnabledCommandBoutton(Me, False, False, True)
       Call basCommForm.pShowMessageLabel(Me, lblMessage, True, "取得中です...", 3)
-      basComm.pRetVal = MDBGetSysemList(txtMDBFull.Text.Trim)
+      basComm.pRetVal = MDBGetSystemList(txtMDBFull.Text.Trim)
       If basComm.pRetVal = basComm.eRetCode.failed Then
         cmdReverse.Visible = False
       Else
@@ -211,7 +211,7 @@ Public Class frmPostgreSQLtoTB
       '← チェックのみ
     ElseIf lstSystem.SelectedIndex = -1 Then
       msgDsp = "リバース先のシステム名が選択されていません."
-      MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msgDsp, "確認",
+      MessageBox.Show(Me, msgDsp, "確認",
                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       lstSystem.Focus()
     Else
@@ -219,7 +219,7 @@ Public Class frmPostgreSQLtoTB
       basComm.pRetVal = ChkForm()
       If basComm.pRetVal = basComm.eRetCode.failed Then
       Else
-        rBtn1 = CType(MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msgDsp, "確認",
+        rBtn1 = CType(MessageBox.Show(Me, msgDsp, "確認",
                           MessageBoxButtons.YesNo, MessageBoxIcon.Question), MsgBoxResult)
         If rBtn1 = MsgBoxResult.No Then
         Else
@@ -253,7 +253,7 @@ Public Class frmPostgreSQLtoTB
       msg = "Table Editorが"
       msg &= vbNewLine & "所定のフォルダにインストールされていないようです。"
       msg &= vbNewLine & "C:\Program Files (x86)\TableEditor"
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                       MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     Else
       Call basFile.pOpenExplorer(strFileNmFull)
@@ -331,7 +331,7 @@ Public Class frmPostgreSQLtoTB
 
   End Sub
   'リストの表示/非表示
-  Private Sub cmdAccessOpenDBlist_Click(sender As Object, e As EventArgs) Handles cmdPostgreSQLOpenDBlist.Click
+  Private Sub cmdPostgreSQLOpenDBlist_Click(sender As Object, e As EventArgs) Handles cmdPostgreSQLOpenDBlist.Click
     lstPostgreSQLList.Visible = Not lstPostgreSQLList.Visible
     If lstPostgreSQLList.Visible Then
       lstPostgreSQLList.Focus()
@@ -395,7 +395,7 @@ Public Class frmPostgreSQLtoTB
       Exit Sub
     End If
 
-    ' This expects "file<TAB>padded full path" as built in MDBGetSysemList.
+    ' This expects "file<TAB>padded full path" as built in MDBGetSystemList.
     Dim strItem() As String = lstMDBFile.Text.Split(ControlChars.Tab)
     If strItem.Length <> 2 Then
     Else
@@ -466,22 +466,22 @@ Public Class frmPostgreSQLtoTB
     Dim strFileName() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
     Dim attr As FileAttributes = FileAttributes.Normal
     Dim strMsg As String = "フォルダは追加できません."
-    Dim strExec As String = ""
+    Dim strExtend As String = ""
     Dim intGet As Integer = 0
 
     Application.DoEvents()
 
     If strFileName.Length > 1 Then
       strMsg = "複数のファイルは追加できません."
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), strMsg, "確認",
+      Call MessageBox.Show(Me, strMsg, "確認",
                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     Else
       attr = File.GetAttributes(strFileName(0))
       If (attr And FileAttributes.Directory) = FileAttributes.Directory Then
         'フォルダ
       Else
-        strExec = basFile.pGetFileName2ExtendNameNet(strFileName(0)).ToLower
-        If strExec <> "mdb" Then
+        strExtend = basFile.pGetFileName2ExtendNameNet(strFileName(0)).ToLower
+        If strExtend <> "mdb" Then
           strMsg = "拡張子.mdb 以外は追加でききません."
         Else
           txtMDBFile.Text = basFile.pGetFilePathName2FileNameNet(strFileName(0))
@@ -490,13 +490,13 @@ Public Class frmPostgreSQLtoTB
         End If
       End If
       If intGet = 0 Then
-        Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), strMsg, "確認",
+        Call MessageBox.Show(Me, strMsg, "確認",
                              MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       Else
         Call basCommForm.pEnabledCommandBoutton(Me, False, False, True)
         Call basCommForm.pShowMessageLabel(Me, lblMessage, True, "取得中です...", 3)
 
-        basComm.pRetVal = MDBGetSysemList(txtMDBFull.Text.Trim)
+        basComm.pRetVal = MDBGetSystemList(txtMDBFull.Text.Trim)
         If basComm.pRetVal = basComm.eRetCode.failed Then
           cmdReverse.Visible = False
         Else
@@ -550,7 +550,6 @@ Public Class frmPostgreSQLtoTB
 
     Dim strAddString As String = cmbAddString.Text.Trim
     Dim intLen As Integer = strAddString.Length
-    Dim bolErr As Boolean = False
 
     Try
 
@@ -576,16 +575,15 @@ Public Class frmPostgreSQLtoTB
       End If
     Catch ex As Exception
       msg = "ChkForm.でエラーがありました."
-      msg &= Chr(13) & Chr(10) & " " & ex.Message
-      bolErr = True
+      msg &= vbCrLf & " " & ex.Message
     End Try
 
     If msg.Length = 0 Then
     Else
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                   MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       ChkForm = basComm.eRetCode.failed
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), False, True)
+      Call AddLog(msg.Replace(vbCrLf, "."), False, True)
     End If
 
   End Function
@@ -670,10 +668,10 @@ Public Class frmPostgreSQLtoTB
       lstPostgreSQLList.Sorted = False
 
       If IO.File.Exists(strPath) Then
-        Dim strBuf As IO.StreamReader = New IO.StreamReader(strPath) '読み込みファイルオープン
+        Dim objReader As IO.StreamReader = New IO.StreamReader(strPath) '読み込みファイルオープン
         Try
           Do
-            strLine = strBuf.ReadLine()
+            strLine = objReader.ReadLine()
             If strLine Is Nothing Then Exit Do
             strLine = basComm.pIn2String(strLine, False, "", False)
             ' Any line containing "#" anywhere is skipped as a comment. This includes a saved
@@ -685,7 +683,7 @@ Public Class frmPostgreSQLtoTB
         Catch ex As Exception
 
         Finally
-          strBuf.Close()                                     'ファイルのクローズ
+          objReader.Close()                                     'ファイルのクローズ
         End Try
         ' Sorting is switched off while loading and on afterwards, so the list is sorted once the
         ' file has been read.
@@ -699,21 +697,21 @@ Public Class frmPostgreSQLtoTB
         IO.File.Delete(strPath)
       End If
 
-      Dim strBufS As IO.StreamWriter = New IO.StreamWriter(strPath)
+      Dim objWriter As IO.StreamWriter = New IO.StreamWriter(strPath)
       Try
-        strBufS.WriteLine("#-----------------------------------")
-        strBufS.WriteLine("# App Name    : " & basFile.pGetAppExeName)
-        strBufS.WriteLine("# App Version : " & _
+        objWriter.WriteLine("#-----------------------------------")
+        objWriter.WriteLine("# App Name    : " & basFile.pGetAppExeName)
+        objWriter.WriteLine("# App Version : " & _
                 basComm.pGetAppVersion(True))               'File.をバージョン
-        strBufS.WriteLine("#-----------------------------------")
-        strBufS.WriteLine("")
+        objWriter.WriteLine("#-----------------------------------")
+        objWriter.WriteLine("")
         For I = 0 To lstPostgreSQLList.Items.Count - 1
-          strBufS.WriteLine(lstPostgreSQLList.Items(I))
+          objWriter.WriteLine(lstPostgreSQLList.Items(I))
         Next
       Catch ex As Exception
 
       Finally
-        strBufS.Close()                                     'ファイルのクローズ
+        objWriter.Close()                                     'ファイルのクローズ
       End Try
     End If
 
@@ -740,10 +738,10 @@ Public Class frmPostgreSQLtoTB
       lstMDBFile.Sorted = False
 
       If IO.File.Exists(strPath) Then
-        Dim strBuf As IO.StreamReader = New IO.StreamReader(strPath) '読み込みファイルオープン
+        Dim objReader As IO.StreamReader = New IO.StreamReader(strPath) '読み込みファイルオープン
         Try
           Do
-            strLine = strBuf.ReadLine()
+            strLine = objReader.ReadLine()
             If strLine Is Nothing Then Exit Do
             strLine = basComm.pIn2String(strLine, False, "", False)
             If strLine.IndexOf("#") > -1 Then
@@ -759,7 +757,7 @@ Public Class frmPostgreSQLtoTB
         Catch ex As Exception
 
         Finally
-          strBuf.Close()                                     'ファイルのクローズ
+          objReader.Close()                                     'ファイルのクローズ
         End Try
         lstMDBFile.Sorted = True
       End If
@@ -769,21 +767,21 @@ Public Class frmPostgreSQLtoTB
         IO.File.Delete(strPath)
       End If
 
-      Dim strBufS As IO.StreamWriter = New IO.StreamWriter(strPath)
+      Dim objWriter As IO.StreamWriter = New IO.StreamWriter(strPath)
       Try
-        strBufS.WriteLine("#-----------------------------------")
-        strBufS.WriteLine("# App Name    : " & basFile.pGetAppExeName)
-        strBufS.WriteLine("# App Version : " & _
+        objWriter.WriteLine("#-----------------------------------")
+        objWriter.WriteLine("# App Name    : " & basFile.pGetAppExeName)
+        objWriter.WriteLine("# App Version : " & _
                 basComm.pGetAppVersion(True))               'File.をバージョン
-        strBufS.WriteLine("#-----------------------------------")
-        strBufS.WriteLine("")
+        objWriter.WriteLine("#-----------------------------------")
+        objWriter.WriteLine("")
         For I = 0 To lstMDBFile.Items.Count - 1
-          strBufS.WriteLine(lstMDBFile.Items(I))
+          objWriter.WriteLine(lstMDBFile.Items(I))
         Next
       Catch ex As Exception
 
       Finally
-        strBufS.Close()                                     'ファイルのクローズ
+        objWriter.Close()                                     'ファイルのクローズ
       End Try
     End If
   End Sub
@@ -800,7 +798,6 @@ Public Class frmPostgreSQLtoTB
     Dim strFile As String = ""
     Dim strLine As String
     Dim lngChk As Integer = 0
-    Dim dblBuf As Double = 0
     Dim strTagName As String
     Dim strDataValue As String = ""
     Dim dblValue As Double = 0
@@ -884,10 +881,8 @@ Public Class frmPostgreSQLtoTB
     Dim strFile As String = ""
     Dim strLine As String
     Dim lngChk As Integer = 0
-    Dim dblBuf As Double = 0
     Dim strTagName As String
     Dim strDataValue As String = ""
-    Dim dblValue As Double = 0
     Dim bolValue As Boolean = False
     Dim strHostName As String = ""
     Dim strUserName As String = ""
@@ -927,11 +922,10 @@ Public Class frmPostgreSQLtoTB
                 Else
                   bolValue = False
                 End If
-                dblValue = basComm.pIn2Number(strDataValue)
 
                 If strTagName = "REVERSE_TO_SYSTEM:" Then
                   ' The saved system can be selected only when lstSystem is already filled.
-                  ' Callers therefore run MDBGetSysemList first.
+                  ' Callers therefore run MDBGetSystemList first.
                   If lstSystem.Items.Count = 0 Then
                   Else
                     lstSystem.Text = strDataValue
@@ -1104,23 +1098,23 @@ Public Class frmPostgreSQLtoTB
       End If
     Catch ex As Exception
       msg = "PostgreSQLChkInput.でエラーがありました."
-      msg &= Chr(13) & Chr(10) & " " & ex.Message
+      msg &= vbCrLf & " " & ex.Message
     End Try
 
     If msg.Length = 0 Then
     Else
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                               MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       PostgreSQLChkInput = basComm.eRetCode.failed
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), False, True)
+      Call AddLog(msg.Replace(vbCrLf, "."), False, True)
     End If
   End Function
 
   ''' <summary>
-  ''' Wraps the date in pDATE quotes in the given format for Access SQL text.
+  ''' Wraps the date in mDATE_QUOTE quotes in the given format for Access SQL text.
   ''' </summary>
   Private Function pDBDateSQL(ByVal datDate As Date, Optional ByVal strFormat As String = "yyyy/MM/dd HH:mm:ss") As String
-    pDBDateSQL = pDATE & datDate.ToString(strFormat) & pDATE
+    pDBDateSQL = mDATE_QUOTE & datDate.ToString(strFormat) & mDATE_QUOTE
   End Function
 
   '**********************************************************************
@@ -1187,21 +1181,21 @@ Public Class frmPostgreSQLtoTB
     Catch ex As NpgsqlException
       'データベース関連
       msg = "PostgreSQLDbConnection.でエラーがありました."
-      msg &= Chr(13) & Chr(10) & " " & ex.Message
+      msg &= vbCrLf & " " & ex.Message
 
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), ""), True, True)
+      Call AddLog(msg.Replace(vbCrLf, ""), True, True)
       Call AddLog(strHostName & " : " & strUserName, False)
 
     Catch ex As Exception
       'データベース関連
       msg = "PostgreSQLDbConnection.でエラーがありました."
-      msg &= Chr(13) & Chr(10) & " " & ex.Message
+      msg &= vbCrLf & " " & ex.Message
 
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), ""), True, True)
+      Call AddLog(msg.Replace(vbCrLf, ""), True, True)
       Call AddLog(strHostName & " : " & strUserName, False)
 
     End Try
@@ -1226,9 +1220,8 @@ Public Class frmPostgreSQLtoTB
     Dim msg As String = ""
     Dim I As Integer = 0
     Dim strObjectName As String = ""
-    Dim strTmp As String = ""
-    Dim strTmpID As String = ""                                         'ID
-    Dim intTmp As Integer = 0
+    Dim strTableName As String = ""
+    Dim strShortName As String = ""                                         '略名
     Dim strDspLog As String = ""
     Dim intLenHead As Integer = 0
 
@@ -1239,14 +1232,12 @@ Public Class frmPostgreSQLtoTB
     Dim strTB_DBNAME As String = txtNpgSQLDbName.Text.Trim
     Dim objTableInfo As New List(Of minfTable)
     Dim objInfTableTmp As New minfTable
-    Dim strTB_TABLE_NAME As String = ""
+    Dim strCOLUMN_NAME As String = ""
     Dim intOrdinalPos As Integer = 0
     Dim strPKey As String = ""
     Dim strDataType As String = ""
-    Dim strDefData As String = ""
-    Dim lngObjectId As Long = 0
-    Dim bolTable As Boolean = False
-    Dim strAddCommt As String = ""
+    Dim bolTableExist As Boolean = False
+    Dim strTableComment As String = ""
     Dim lngID As Long = 0                         'ID用
     Dim intDIGIT As Integer = 0                                           '数字型用
     Dim intDIGIT_T As Integer = 0                                         '数字型用
@@ -1255,9 +1246,8 @@ Public Class frmPostgreSQLtoTB
     Dim strDATA_DEFAULT As String = ""
     Dim strNULLABLE As String = ""                                        'NULL定義
     Dim strCOMMENTS As String = ""                                        'コメント
-    Dim strArrCOMMENTS() As String = Nothing                              '改行などの文字があるとき
     Dim dblTableCount As Double = 0
-    Dim intMaxLenHead As Integer = 254
+    Dim intMaxLenComment As Integer = 254
     Dim strAddStringPos_Before As String = ""                           '追加文字位置(前)
     Dim strAddStringPos_After As String = ""                            '追加文字位置(後)
 
@@ -1267,7 +1257,7 @@ Public Class frmPostgreSQLtoTB
     Dim pMDBDR As System.Data.OleDb.OleDbDataReader = Nothing
     Dim strSQL As String = ""
 
-    Dim bolNotDelete As Boolean = False
+    Dim bolReverseDB As Boolean = False
     Dim intReverseDB As Integer = 0
 
     '<< メイン処理 >>
@@ -1298,9 +1288,9 @@ Public Class frmPostgreSQLtoTB
       basComm.pRetVal = MDBConnect(strFileFull, pMDBConn)
       If basComm.pRetVal = basComm.eRetCode.failed Then
         msg = "MDBファイルに接続できませんでした."
-        Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), True, True)
+        Call AddLog(msg.Replace(vbCrLf, "."), True, True)
         msg = txtMDBFile.Text
-        Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), False, True)
+        Call AddLog(msg.Replace(vbCrLf, "."), False, True)
       Else
         msg = strTB_DBNAME & " から " & _
                           txtMDBFile.Text & "." & strSystemNm & " へ"
@@ -1317,13 +1307,13 @@ Public Class frmPostgreSQLtoTB
         strSQL &= " ,d.description as COMMENTS"
         strSQL &= " ,t.relid as tableid"
         ' n_live_tup is PostgreSQL's statistics estimate of live rows. It stays as the stored
-        ' count unless the exact COUNT(*) at 1928 replaces it.
+        ' count unless the exact COUNT(*) below replaces it.
         strSQL &= " ,t.n_live_tup as tablerows"
         strSQL &= " FROM pg_stat_user_tables as t"
         strSQL &= " LEFT OUTER JOIN pg_description as d"
         strSQL &= " ON t.relid = d.objoid"
         ' objsubid = 0 selects the comment on the table itself. Column comments use the column
-        ' number, as in the subquery at 1962.
+        ' number, as in the column query below.
         strSQL &= " AND d.objsubid = 0"
         strSQL &= " ORDER BY relname "
 
@@ -1373,17 +1363,16 @@ Public Class frmPostgreSQLtoTB
               '******************************
               ' Table Loop
               '******************************
-              strTmp = objTableInfo(I).strTableName.Trim
-              ' 画面名等 and 日本語名 use the raw PostgreSQL name held in strTmp, while テーブル名 uses the
+              strTableName = objTableInfo(I).strTableName.Trim
+              ' 画面名等 and 日本語名 use the raw PostgreSQL name held in strTableName, while テーブル名 uses the
               ' name with the extra text added. For example, "orders" with "_rv" set to 後に becomes
-              ' "orders_rv". Lookups at 1999 and 2102 use the raw name, so the extra text can
+              ' "orders_rv". The lookups below use the raw name, so the extra text can
               ' change between runs without creating a second row.
               strObjectName = strAddStringPos_Before & objTableInfo(I).strTableName.Trim & strAddStringPos_After
 
-              strAddCommt = objTableInfo(I).strComment
-              lngObjectId = objTableInfo(I).lngObjectID
-              If strAddCommt.Length > 0 Then
-                strAddCommt = basComm.pReplaceDbInvalidChar(strAddCommt, 0)
+              strTableComment = objTableInfo(I).strComment
+              If strTableComment.Length > 0 Then
+                strTableComment = basComm.pReplaceDbInvalidChar(strTableComment, 0)
               End If
 
               dblTableCount = objTableInfo(I).dblTableRows
@@ -1391,23 +1380,23 @@ Public Class frmPostgreSQLtoTB
               '------------------------
               ' MDB.へインサート実行
               '------------------------
-              If strAddCommt.Length > intMaxLenHead Then
-                ' Comments longer than intMaxLenHead are cut to 254 characters after
+              If strTableComment.Length > intMaxLenComment Then
+                ' Comments longer than intMaxLenComment are cut to that length after
                 ' pReplaceDbInvalidChar has run.
-                strAddCommt = strAddCommt.Substring(0, 254)
+                strTableComment = strTableComment.Substring(0, intMaxLenComment)
               End If
 
               '----------------
-              ' ID取得
+              ' 略名取得
               '----------------
               intLenHead = strObjectName.Length
               ' 略名 receives the first 20 characters of the decorated name, trimmed. For example,
               ' "customer_order_history" with "_rv" appended becomes "customer_order_history_rv",
               ' which is cut to "customer_order_histo".
               If intLenHead > 20 Then intLenHead = 20
-              strTmpID = strObjectName.Substring(0, intLenHead).Trim
-              lblMessageStatus.Text = " " & strTmp & " 処理中です..."
-              Call AddLog(" Reverse : " & strTmp, False)
+              strShortName = strObjectName.Substring(0, intLenHead).Trim
+              lblMessageStatus.Text = " " & strTableName & " 処理中です..."
+              Call AddLog(" Reverse : " & strTableName, False)
               objProgressBar.Value = I
               Application.DoEvents()
 
@@ -1423,7 +1412,7 @@ Public Class frmPostgreSQLtoTB
                 strSQL &= " COUNT(*) as CNT"
                 ' The table name is written as a quoted identifier with embedded double quotes
                 ' doubled, so mixed-case names such as "Order" are matched exactly.
-                strSQL &= " FROM """ & strTmp.Replace("""", """""") & """"
+                strSQL &= " FROM """ & strTableName.Replace("""", """""") & """"
 
                 pCmd.CommandText = strSQL
                 pDR = pCmd.ExecuteReader()
@@ -1451,7 +1440,7 @@ Public Class frmPostgreSQLtoTB
               strSQL &= " ,0  as DATA_SCALE"                                                    '<<PostgreSQL>>ない
               strSQL &= " ,c.IS_NULLABLE    as NULLABLE"
               strSQL &= " ,c.COLUMN_DEFAULT as DATA_DEFAULT "
-              strSQL &= " ,pk.column_name  as PK_NANE"
+              strSQL &= " ,pk.column_name  as PK_NAME"
               strSQL &= " ,( SELECT d.description "
               strSQL &= "   FROM pg_description as d "
               strSQL &= "   WHERE d.objoid   = t.relid "
@@ -1459,20 +1448,20 @@ Public Class frmPostgreSQLtoTB
               strSQL &= "  ) as COMMENTS "
               strSQL &= " FROM pg_stat_user_tables as t"
 
-              ' Columns are joined on table name only. The WHERE on relid at 1980 restricts the
+              ' Columns are joined on table name only. The WHERE on relid restricts the
               ' result to one table. The primary-key joins leave pk.column_name NULL for every
               ' column that is not in the key.
               strSQL &= "  LEFT OUTER JOIN information_schema.columns as c"
               strSQL &= "    ON  t.relname= c.table_name"
 
               strSQL &= "  LEFT OUTER JOIN information_schema.table_constraints as tc"
-              strSQL &= "    ON  tc.table_name       = '" & SqlText(strTmp) & "' "
+              strSQL &= "    ON  tc.table_name       = '" & SqlText(strTableName) & "' "
               strSQL &= "    AND tc.constraint_type  = 'PRIMARY KEY'"
 
               strSQL &= "  LEFT OUTER JOIN information_schema.constraint_column_usage as pk"
               strSQL &= "    ON  tc.table_catalog    = pk.table_catalog "
               strSQL &= "    AND tc.table_schema     = pk.table_schema "
-              strSQL &= "    AND tc.table_name       = '" & SqlText(strTmp) & "' "
+              strSQL &= "    AND tc.table_name       = '" & SqlText(strTableName) & "' "
               strSQL &= "    AND tc.constraint_name  = pk.constraint_name "
               strSQL &= "    AND c.column_name       = pk.column_name  "
 
@@ -1483,8 +1472,8 @@ Public Class frmPostgreSQLtoTB
               pDR = pCmd.ExecuteReader()
 
               If pDR.HasRows = False Then
-                bolTable = False
-                bolNotDelete = False
+                bolTableExist = False
+                bolReverseDB = False
 
                 '処理なし
                 msg = strTB_DBNAME & ".にテーブルはありませんでした."
@@ -1501,25 +1490,25 @@ Public Class frmPostgreSQLtoTB
                 strSQL = "Select "
                 strSQL &= " * "
                 strSQL &= " FROM MAS_TABLEINFO "
-                strSQL &= " WHERE 画面名等   = '" & SqlText(strTmp) & "'"           'テーブル名 = ID
+                strSQL &= " WHERE 画面名等   = '" & SqlText(strTableName) & "'"           'テーブル名 = ID
                 strSQL &= " AND   システム名 = '" & SqlText(strSystemNm) & "'"
                 pMDBCmd.CommandText = strSQL
                 pMDBDR = pMDBCmd.ExecuteReader()
                 If Not pMDBDR.HasRows Then
-                  bolTable = False
+                  bolTableExist = False
                 Else
                   pMDBDR.Read()
-                  bolTable = True
+                  bolTableExist = True
                   lngID = CLng(pIn2Number(pMDBDR("ID")))
                   intReverseDB = CInt(pIn2Number(pMDBDR("REVERSE_DB")))
                   ' A REVERSE_DB of 0 marks a row as entered by hand, not by a reverse. That row
                   ' keeps its field details and only its counts change. Any other value marks it
                   ' as reverse-owned, so its details are rebuilt.
-                  If intReverseDB = 0 Then bolNotDelete = False Else bolNotDelete = True
+                  If intReverseDB = 0 Then bolReverseDB = False Else bolReverseDB = True
                 End If
                 pMDBDR.Close()
 
-                If bolTable Then
+                If bolTableExist Then
                   ' ------------
                   'テーブルが既存の時、件数のみ更新
                   ' ------------
@@ -1527,11 +1516,11 @@ Public Class frmPostgreSQLtoTB
                   strSQL &= " SET "
                   ' The first item after SET has no leading comma and every later item starts with
                   ' one. The branch that runs first must therefore be the one that opens the list.
-                  If bolNotDelete = False Then
+                  If bolReverseDB = False Then
                     strSQL &= "  現在数       =  " & Trim(CStr(dblTableCount))
                   Else
                     If chkNameJPN.Checked = False Then
-                      strSQL &= " 日本語名  = '" & SqlText(strTmp) & "'"
+                      strSQL &= " 日本語名  = '" & SqlText(strTableName) & "'"
                     Else
                       strSQL &= " 日本語名  = '" & SqlText(strObjectName) & "'"
                     End If
@@ -1570,21 +1559,21 @@ Public Class frmPostgreSQLtoTB
                   strSQL &= " ) Values ("
 
                   strSQL &= "  '" & SqlText(strSystemNm) & "'"
-                  strSQL &= " ,'" & SqlText(strTmp) & "'"
+                  strSQL &= " ,'" & SqlText(strTableName) & "'"
                   strSQL &= " ,'" & SqlText(strObjectName) & "'"
 
                   If chkNameJPN.Checked = False Then
-                    strSQL &= " ,'" & SqlText(strTmp) & "'"            '日本語名
+                    strSQL &= " ,'" & SqlText(strTableName) & "'"            '日本語名
                   Else
                     strSQL &= " ,'" & SqlText(strObjectName) & "'"     '日本語名(+追加文字)
                   End If
 
-                  strSQL &= " ,'" & GetTableNameTo分類(strTmp) & "'"        '分類
+                  strSQL &= " ,'" & GetTableNameTo分類(strTableName) & "'"        '分類
 
-                  If strAddCommt.Length = 0 Then
-                    strSQL &= " ,'Reverse : " & SqlText(strTmp) & "'"
+                  If strTableComment.Length = 0 Then
+                    strSQL &= " ,'Reverse : " & SqlText(strTableName) & "'"
                   Else
-                    strSQL &= " ,'" & SqlText(strAddCommt) & "'"
+                    strSQL &= " ,'" & SqlText(strTableComment) & "'"
                   End If
                   strSQL &= " ,'Server'"                                        '格納先.PostgreSQLは、Server
                   strSQL &= " ,'PostgreSQL'"                                    'ファイル種別
@@ -1596,7 +1585,7 @@ Public Class frmPostgreSQLtoTB
                   ' -1 is Access True for REVERSE_DB. It is what lets the next run delete and
                   ' rebuild this table's details.
                   strSQL &= " ,-1"
-                  strSQL &= " ,'" & SqlText(strTmpID) & "'"                          'ID
+                  strSQL &= " ,'" & SqlText(strShortName) & "'"                          '略名
                   strSQL &= " ,'適時'"                                 '作成間隔
                   strSQL &= " , " & Trim(CStr(dblTableCount))                            '初期値=count
                   strSQL &= " , 1"                                '現在保持
@@ -1611,7 +1600,7 @@ Public Class frmPostgreSQLtoTB
                   strSQL = "Select "
                   strSQL &= " * "
                   strSQL &= " FROM MAS_TABLEINFO"
-                  strSQL &= " WHERE 画面名等   = '" & SqlText(strTmp) & "'"           'テーブル名 = ID
+                  strSQL &= " WHERE 画面名等   = '" & SqlText(strTableName) & "'"           'テーブル名 = ID
                   strSQL &= " AND   システム名 = '" & SqlText(strSystemNm) & "'"
                   pMDBCmd.CommandText = strSQL
                   pMDBDR = pMDBCmd.ExecuteReader()
@@ -1623,12 +1612,12 @@ Public Class frmPostgreSQLtoTB
                   End If
                   pMDBDR.Close()
                   ' A table inserted in this run always gets its details written.
-                  bolNotDelete = True
+                  bolReverseDB = True
                 End If
 
                 ' Three outcomes: a hand-entered row is only logged, a row without an ID is logged
                 ' as an error, and only reverse-owned rows with an ID get their details replaced.
-                If bolNotDelete = False Then
+                If bolReverseDB = False Then
                   ' ---------
                   'レコードが、標準と同じ時、詳細を更新できないため.
                   ' ---------
@@ -1656,12 +1645,12 @@ Public Class frmPostgreSQLtoTB
                   While pDR.Read()
                     '***********************************************************************************
                     '* 列ループ.
-                    'FEILD_ID,FEILD_NAME,COLUMN_ID,DATA_TYPE,DATA_SCALE,DATA_LENGTH,DATA_PRECISION,NULLABLE,DATA_DEFAULT,PK_NANE
+                    'FEILD_ID,FEILD_NAME,COLUMN_ID,DATA_TYPE,DATA_SCALE,DATA_LENGTH,DATA_PRECISION,NULLABLE,DATA_DEFAULT,PK_NAME
                     '***********************************************************************************
 
-                    strTB_TABLE_NAME = pIn2String(pDR("COLUMN_NAME"), False, "", False)
+                    strCOLUMN_NAME = pIn2String(pDR("COLUMN_NAME"), False, "", False)
                     intOrdinalPos = CInt(pIn2Number(pDR("ordinal_position")))         '序数
-                    strPKey = pIn2String(pDR("PK_NANE"), False, "", False).ToLower          'PrimaryKey
+                    strPKey = pIn2String(pDR("PK_NAME"), False, "", False).ToLower          'PrimaryKey
                     strDataType = pIn2String(pDR("DATA_TYPE"), False, "", False)             'nvarchar2
 
                     ' Only "character varying" is shortened. Every other type name is stored
@@ -1683,7 +1672,6 @@ Public Class frmPostgreSQLtoTB
                     ' 32 in binary radix, so an integer column stores 32.
                     If intDIGIT_T > 0 Then
                       intDIGIT = intDIGIT_T
-                      intDIGIT_K = intDIGIT_K
                     Else
                       intDIGIT = intDIGIT_Length                                          'nvarchar2などのため.
                       intDIGIT_K = 0
@@ -1692,7 +1680,6 @@ Public Class frmPostgreSQLtoTB
                     ' ----------
                     'MAS_TABLEDETAILES.Insert
                     ' ---------
-                    strDefData = ""
                     strDATA_DEFAULT = pIn2String(pDR("DATA_DEFAULT"), False, "", False)             'デフォルト値
                     strNULLABLE = pIn2String(pDR("NULLABLE"), False, "", False)                'NOT NULL / NULL
                     strCOMMENTS = pIn2String(pDR("COMMENTS"), False, "", False)
@@ -1702,8 +1689,8 @@ Public Class frmPostgreSQLtoTB
                       strCOMMENTS = basComm.pReplaceDbInvalidChar(strCOMMENTS, 0)
                     End If
 
-                    If strCOMMENTS.Length > intMaxLenHead Then
-                      strCOMMENTS = strCOMMENTS.Substring(0, 254)
+                    If strCOMMENTS.Length > intMaxLenComment Then
+                      strCOMMENTS = strCOMMENTS.Substring(0, intMaxLenComment)
                     End If
 
                     strSQL = " InSert Into MAS_TABLEDETAILES ( "
@@ -1730,8 +1717,8 @@ Public Class frmPostgreSQLtoTB
                     ' PostgreSQL's numbering, and those gaps are kept.
                     strSQL &= " , " & intOrdinalPos.ToString                    'rowno
                     strSQL &= " , " & intOrdinalPos.ToString                    'Display
-                    strSQL &= " ,'" & SqlText(strTB_TABLE_NAME) & "'"              '日本語名
-                    strSQL &= " ,'" & SqlText(strTB_TABLE_NAME) & "'"        '項目名=英字名)
+                    strSQL &= " ,'" & SqlText(strCOLUMN_NAME) & "'"              '日本語名
+                    strSQL &= " ,'" & SqlText(strCOLUMN_NAME) & "'"        '項目名=英字名)
 
                     ' -1 is Access True, marking a primary-key column.
                     If strPKey.Length > 0 Then
@@ -1778,20 +1765,20 @@ Public Class frmPostgreSQLtoTB
       ' A reader left open here would block the next command on mNpgSQLConn.
       If pDR IsNot Nothing Then pDR.Close()
       msg = "PostgreSQLDBtoMDBReverse.でエラーがありました."
-      msg &= Chr(13) & Chr(10) & " " & ex.Message
+      msg &= vbCrLf & " " & ex.Message
 
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), True, True)
+      Call AddLog(msg.Replace(vbCrLf, "."), True, True)
 
       strDspLog = ""
-      If strTmp.Length = 0 Then
+      If strTableName.Length = 0 Then
       Else
-        strDspLog = "TB : " & strTmp
+        strDspLog = "TB : " & strTableName
       End If
-      If strTB_TABLE_NAME.Length = 0 Then
+      If strCOLUMN_NAME.Length = 0 Then
       Else
-        strDspLog &= "FD : " & strTB_TABLE_NAME
+        strDspLog &= "FD : " & strCOLUMN_NAME
       End If
 
       Call AddLog(strDspLog, True, True)
@@ -1835,12 +1822,12 @@ Public Class frmPostgreSQLtoTB
     basComm.pRetVal = basFile.pChk_File(strFileFull)
     If basComm.pRetVal = basComm.eRetCode.failed Then
       msg = "指定のファイルが存在していません."
-      msg &= Chr(13) & Chr(10) & "管理者に連絡してください."
+      msg &= vbCrLf & "管理者に連絡してください."
     Else
       basComm.pRetVal = basAccessDB.pOLEDBConnectDB(strFileFull, rMDBConn, "", "", False, "")
       If basComm.pRetVal = basComm.eRetCode.failed Then
         msg = "データベースに接続できませんでした."
-        msg &= Chr(13) & Chr(10) & "管理者に連絡してください."
+        msg &= vbCrLf & "管理者に連絡してください."
       Else
         MDBConnect = basComm.eRetCode.ok
       End If
@@ -1849,7 +1836,7 @@ Public Class frmPostgreSQLtoTB
     If msg.Length = 0 Then
       MDBConnect = basComm.eRetCode.ok
     Else
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
       MDBConnect = basComm.eRetCode.failed
     End If
@@ -1857,7 +1844,7 @@ Public Class frmPostgreSQLtoTB
   End Function
 
   '**********************************************************************
-  ' Function name : MDBGetSysemList
+  ' Function name : MDBGetSystemList
   ' Description   : MDBファイルからシステム一覧を取得
   ' Parameter     : strFileFull  : ファイル名(フル)
   ' Return        : eRet.failed  : NG
@@ -1865,8 +1852,8 @@ Public Class frmPostgreSQLtoTB
   ' Date          : 2022/05/05
   ' Update        : 2022/05/05
   '**********************************************************************
-  Private Function MDBGetSysemList(strFileFull As String) As basComm.eRetCode
-    MDBGetSysemList = basComm.eRetCode.failed
+  Private Function MDBGetSystemList(strFileFull As String) As basComm.eRetCode
+    MDBGetSystemList = basComm.eRetCode.failed
     Dim msg As String = ""
     Dim pMDBConn As System.Data.OleDb.OleDbConnection = Nothing
     Dim pMDBCmd As New System.Data.OleDb.OleDbCommand
@@ -1911,7 +1898,7 @@ Public Class frmPostgreSQLtoTB
           lstSystem.Items.Add(pIn2String(pMDBDR("システム名"), False, "", False))
         Loop
 
-        MDBGetSysemList = basComm.eRetCode.ok
+        MDBGetSystemList = basComm.eRetCode.ok
 
         ' The MDB is added to the recent list only when MAS_SYSTEM returned at least one row.
         strAdd = txtMDBFile.Text.Trim & vbTab & mSPACE100 & txtMDBFull.Text
@@ -1927,7 +1914,7 @@ Public Class frmPostgreSQLtoTB
         Call AddLog(txtMDBFile.Text.Trim, False, True)
       Else
         Call AddLog(txtMDBFile.Text.Trim & "に接続しました.", True)
-        MDBGetSysemList = basComm.eRetCode.ok
+        MDBGetSystemList = basComm.eRetCode.ok
       End If
 
     Catch ex As Exception
@@ -1944,12 +1931,12 @@ Public Class frmPostgreSQLtoTB
       End If
       If strMsgSub.Length = 0 Then
         msg = "MDBGetSysemList.でエラーがありました."
-        msg &= Chr(13) & Chr(10) & " " & ex.Message
+        msg &= vbCrLf & " " & ex.Message
       Else
         msg = strMsgSub
       End If
 
-      Call AddLog(msg.Replace(Chr(13) & Chr(10), "."), True, True)
+      Call AddLog(msg.Replace(vbCrLf, "."), True, True)
       Call AddLog(txtMDBFile.Text.Trim, False, True)
 
     Finally
@@ -1960,11 +1947,11 @@ Public Class frmPostgreSQLtoTB
     End Try
 
     If msg.Length = 0 Then
-      MDBGetSysemList = basComm.eRetCode.ok
+      MDBGetSystemList = basComm.eRetCode.ok
     Else
-      Call MessageBox.Show(CType(Me, Windows.Forms.IWin32Window), msg, "確認",
+      Call MessageBox.Show(Me, msg, "確認",
                                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-      MDBGetSysemList = basComm.eRetCode.failed
+      MDBGetSystemList = basComm.eRetCode.failed
     End If
 
 
