@@ -505,7 +505,7 @@ Partial Public Class frmDBtoTb
                                                                                                     txtSQLServerHostName.KeyPress, txtSQLServerDBname.KeyPress
         'テキストボックスだったら、押されたキーはEnter(Chr(13))か
         'Esc(Chr(27))か
-        If e.KeyChar = Chr(13) OrElse e.KeyChar = Chr(27) Then
+        If e.KeyChar = Chr(Keys.Return) OrElse e.KeyChar = Chr(Keys.Escape) Then
             '押されたキーを、Handledプロパティを使って消去する
             e.Handled = True
         End If

@@ -82,7 +82,7 @@ Partial Public Class frmDBtoTb
 
         Dim cmd As New System.Data.SqlClient.SqlCommand()
         Dim reader As System.Data.SqlClient.SqlDataReader = Nothing
-        Dim strSQlServerUser As String = txtSQLServerUserName.Text.Trim()
+        Dim strSQLServerUser As String = txtSQLServerUserName.Text.Trim()
         Dim oTables As New List(Of minfTable)
         Dim oTable As New minfTable
 
@@ -149,7 +149,7 @@ Partial Public Class frmDBtoTb
             End If
 
 
-            strMsg = strSQlServerUser & " から " & txtMDBFile.Text & "." & strSystemNm & " へ"
+            strMsg = strSQLServerUser & " から " & txtMDBFile.Text & "." & strSystemNm & " へ"
             AddLog(strMsg, False, False, "")
 
             cmd.Connection = mSQLServerConn
@@ -176,7 +176,7 @@ Partial Public Class frmDBtoTb
 
             reader = cmd.ExecuteReader()
             If reader.HasRows = False Then
-                strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                strMsg = strSQLServerUser & ".にテーブルはありませんでした."
                 AddLog(strMsg, False, True, "")
                 reader.Close()
                 Exit Try
@@ -195,12 +195,12 @@ Partial Public Class frmDBtoTb
 
             ' Processing stops here when no table row was read, as well as when HasRows was false.
             If oTables.Count = 0 Then
-                strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                strMsg = strSQLServerUser & ".にテーブルはありませんでした."
                 AddLog(strMsg, False, True, "")
                 Exit Try
             End If
 
-            strMsg = strSQlServerUser & ".に " & oTables.Count.ToString("#,0") & " のテーブルがありました."
+            strMsg = strSQLServerUser & ".に " & oTables.Count.ToString("#,0") & " のテーブルがありました."
             AddLog(strMsg, False, False, "")
 
             ' The maximum is Count + 1 so that the highest value set in the loop, Count - 1,
@@ -341,7 +341,7 @@ Partial Public Class frmDBtoTb
                 ' A table with no columns returned is logged and skipped, and its catalog row is
                 ' neither created nor updated.
                 If reader.HasRows = False Then
-                    strMsg = strSQlServerUser & ".にテーブルはありませんでした."
+                    strMsg = strSQLServerUser & ".にテーブルはありませんでした."
                     AddLog(strMsg, False, True, "")
                     reader.Close()
                 Else
